@@ -1,0 +1,34 @@
+// Stand-in for System.Data.OleDb.OleDbTransaction: a SQLite transaction on the OleDbConnection's database.
+using System.Data.Common;
+using Mono.Data.Sqlite;
+
+namespace System.Data.OleDb
+{
+    public sealed class OleDbTransaction : DbTransaction
+    {
+        private readonly OleDbConnection _connection;
+        internal readonly SqliteTransaction Inner;
+
+        internal OleDbTransaction(OleDbConnection connection, SqliteTransaction inner)
+        {
+            _connection = connection;
+            Inner = inner;
+        }
+
+        public new OleDbConnection Connection { get { return _connection; } }
+
+        protected override DbConnection DbConnection { get { return _connection; } }
+
+        public override IsolationLevel IsolationLevel { get { return Inner.IsolationLevel; } }
+
+        public override void Commit() { Inner.Commit(); }
+
+        public override void Rollback() { Inner.Rollback(); }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing) Inner.Dispose();
+            base.Dispose(disposing);
+        }
+    }
+}
