@@ -8,7 +8,7 @@ using System.Runtime.InteropServices;
 using System.Drawing;
 using System.Data;
 
-namespace MyProject
+namespace DataClass
 {
     public class Class_Function
     {
@@ -173,6 +173,26 @@ namespace MyProject
         {
             Ini ini = new Ini(Application.StartupPath + @"/config.ini");
             ini.Writue(str1, str2, str3);
+        }
+        /// <summary>
+        /// 读取字符串
+        /// </summary>
+        /// <param name="str1">节点</param>
+        /// <param name="str2">键值对</param>
+        public static string ReadIniStr(string str1, string str2, string defaltstr = "")
+        {
+            try
+            {
+                Ini ini = new Ini(Application.StartupPath + @"/config.ini");
+                string str = ini.ReadValue(str1, str2);
+                if (string.IsNullOrEmpty(str))
+                    str = defaltstr;
+                return str;
+            }
+            catch (Exception)
+            {
+                return defaltstr;
+            }
         }
         /// <summary>
         /// 读取整数值
@@ -445,11 +465,12 @@ namespace MyProject
         /// <param name="control">图片</param>
         /// <param name="str_id">编号id</param>
         /// <param name="str_tabel">从那个数据表查找</param>
-        public static bool ChangePhoto(Control control, string str_id, string str_tabel)
+        public static bool ChangePhoto(Control control, string str_id, string str_tabel, string initialDir = null)
         {
             try
             {
                 OpenFileDialog opft = new OpenFileDialog();
+                opft.InitialDirectory = initialDir;
                 opft.Filter = "图像文件(*.BMP;*.JPG;*.GIF;*.png)|*.BMP;*.JPG;*.GIF;*.png";
                 opft.RestoreDirectory = true;
                 if (opft.ShowDialog() == DialogResult.OK)
@@ -466,7 +487,7 @@ namespace MyProject
                         return false;
                     }
                     string stridnsert = "update " + str_tabel + " set 照片=? where id=?";
-                    OleDbConnection ghcon = MyModule.getcon();
+                    OleDbConnection ghcon = new MyModule().getcon();
                     OleDbCommand ghcom = new OleDbCommand(stridnsert, ghcon);
 
                     FileStream ghfs = new FileStream(opft.FileName, FileMode.Open);
@@ -486,7 +507,7 @@ namespace MyProject
                     ghbr.Close();
                     ghfs.Close();
                     ghfs.Dispose();
-                    MyModule.con_close();
+                    new MyModule().con_close();
                     // Reloads the image from the database instead of the chosen file, so the
                     // control shows what was actually stored.
                     Class_Function.SetPhoto(control, str_id, str_tabel);
@@ -550,13 +571,13 @@ namespace MyProject
         public static void SetNullImage(Control control, string str_id, string str_tabel, bool boolsetimage)
         {
             string str = "update " + str_tabel + " set 照片=? where id=?";
-            OleDbConnection getcon = MyModule.getcon();
+            OleDbConnection getcon = new MyModule().getcon();
             OleDbCommand getcom = new OleDbCommand(str, getcon);
             // Same positional order as in ChangePhoto: the null photo first, then the id.
             getcom.Parameters.AddWithValue("?", System.DBNull.Value);
             getcom.Parameters.AddWithValue("?", int.Parse(str_id));
             getcom.ExecuteNonQuery();
-            MyModule.con_close();
+            new MyModule().con_close();
             // The flag picks between the built-in placeholder picture and an empty background. The
             // database is cleared either way.
             if (boolsetimage)

@@ -99,6 +99,7 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("ファイルが作成できません", "注意", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Me.Close()
+            Exit Sub
         End Try
 
         'diary.txt の読み込みとハッシュ表作成
@@ -285,7 +286,7 @@ Public Class Form1
             mnuEditCut.Enabled = False
         End If
 
-        If My.Computer.Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then
+        If My.Computer.Clipboard.ContainsText() Then
             mnuEditPaste.Enabled = True
         Else
             mnuEditPaste.Enabled = False
@@ -485,11 +486,11 @@ Public Class Form1
         Select Case TabControl1.SelectedTab.Name
             Case "TabDiary"
                 ' Paste only when the clipboard holds text.
-                If Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
+                If Clipboard.ContainsText() Then
                     TextBox2.Paste()
                 End If
             Case "TabEditor"
-                If Clipboard.GetDataObject().GetDataPresent(DataFormats.Text) Then
+                If Clipboard.ContainsText() Then
                     TextBox1.Paste()
                 End If
         End Select
@@ -1410,7 +1411,8 @@ Public Class Form1
             ' it.
             Do
                 lineString = sr.ReadLine()
-                If Not (lineString Is Nothing) Then
+                ' A line needs the date and the three commas before the note; shorter lines are skipped.
+                If lineString IsNot Nothing AndAlso lineString.Split(splitDelimit).Length >= 5 Then
                     ' A line splits at its first comma only, so the key is the eight-digit date
                     ' and the rest stays whole for PickupFromTable.
                     lineStrArray = lineString.Split(splitDelimit, 2)
@@ -1482,7 +1484,7 @@ Public Class Form1
                 ' With no picture, the three empty fields keep the note in the fourth position.
                 valueString = ",,,"                      'グラフィックパス、幅、高さ
             End If
-            valueString = valueString + TextBox2.Text.Replace(vbCrLf, vbTab)
+            valueString = valueString + TextBox2.Text.Replace(vbCrLf, vbTab).Replace(vbLf, vbTab)
             hashTable(keyString) = valueString
         End If
 
@@ -1643,7 +1645,7 @@ Public Class Form1
             mnu2EditCut.Enabled = False
         End If
 
-        If My.Computer.Clipboard.GetDataObject.GetDataPresent(DataFormats.Text) Then
+        If My.Computer.Clipboard.ContainsText() Then
             mnu2EditPaste.Enabled = True
         Else
             mnu2EditPaste.Enabled = False

@@ -4,12 +4,13 @@ using System.Data.SqlTypes;
 using System.Data.SqlClient;
 
 
-namespace MyProject
+namespace DataClass
 
 {
+    public class Myclass : MyClass { }
     public class MyClass
     {
-        public static string M_str_sqlcon = "Data Source=203.0.113.10,1433;Database=Examsystem;User id=sa;PWD=YOUR_PASSWORD"; //连接字符串
+        public static string M_str_sqlcon = "Data Source=" + Properties.Settings.Default.RegServer + ",1433;Database=Examsystem;User id=sa;PWD=YOUR_PASSWORD"; //连接字符串
         public static SqlConnection My_con;
         public static bool boolConnect() //连接状态true为已连接
         {

@@ -17,7 +17,7 @@ using System.Threading;
 using System.Xml;
 using Application = System.Windows.Forms.Application;
 using Font = System.Drawing.Font;
-namespace MyProject
+namespace DataClass
 {
     /// <summary>
     /// 自定义的一些公共方法
@@ -47,7 +47,9 @@ namespace MyProject
         public static string str_mail;
         public static string SoftName;
         public static string SoftVersion;
+        public static string softversion { get { return SoftVersion; } set { SoftVersion = value; } }
         public static string UpdateUrl;
+        public static string DownLoadUrl;
 
 //试题参数定义
         //考试类型-等级考试-或者项目考试
@@ -61,7 +63,7 @@ namespace MyProject
         //登录身份管理员为1，考试为2，复习为3
         public static string UserType;
         //考试类别集合
-        public static List<MyProject.ExamType> ExamList;
+        public static List<ExamType> ExamList;
 
         //随机标题
         public static string TitleRandom = "order by newid()";
@@ -112,6 +114,7 @@ namespace MyProject
        
         //数据库连接字符串
         public static string M_str_sqlcon = "provider=microsoft.jet.oledb.4.0; Data Source=" + Application.StartupPath + "/info.exe;Persist Security Info=False;Jet OLEDB:Database Password=DB_PASSWORD;";
+        public static string m_str_sqlcon { get { return M_str_sqlcon; } set { M_str_sqlcon = value; } }
 
         public static string Mean_SQL = "";
         public static string Mean_Table = "";
@@ -153,11 +156,11 @@ namespace MyProject
         /// DES加密
         /// </summary>
         /// <returns></returns>
-        public string Encrypt(string str)
+        public string Encrypt(string str, string strKey = null)
         {
             DESCryptoServiceProvider d = new DESCryptoServiceProvider();
 
-            byte[] key = System.Text.Encoding.Unicode.GetBytes(encryptKey);
+            byte[] key = System.Text.Encoding.Unicode.GetBytes(strKey ?? encryptKey);
 
             byte[] data = System.Text.Encoding.Unicode.GetBytes(str);
             MemoryStream MS = new MemoryStream();
@@ -275,7 +278,7 @@ namespace MyProject
         /// <summary>           
         /// 连接数据库
         /// </summary>
-        public static OleDbConnection getcon()
+        public OleDbConnection getcon()
         {
             try
             {
@@ -287,14 +290,13 @@ namespace MyProject
             catch (Exception e)
             {
                 MessageBox.Show(e.Message);
-                getcon();
                 return null;
             }
         }
         /// <summary>
         /// 关闭数据库
         /// </summary>
-        public static void con_close()
+        public void con_close()
         {
             if (My_con.State == ConnectionState.Open)
             {
@@ -378,6 +380,46 @@ namespace MyProject
             My_com.ExecuteNonQuery();
             My_com.Dispose();
             con_close();
+        }
+        /// <summary>
+        /// 执行带参数的SQL语句：如增加，删除，修改数据
+        /// </summary>
+        /// <param name="SQLstr">string_查询语句</param>
+        /// <param name="values">按顺序对应SQL语句中的?参数</param>
+        public void getsqlcom(string SQLstr, params object[] values)
+        {
+            getsqlcom(new List<SqlStrParameter> { new SqlStrParameter(SQLstr, values) });
+        }
+        /// <summary>
+        /// 在一个事务中依次执行多条带参数的SQL语句
+        /// </summary>
+        public void getsqlcom(List<SqlStrParameter> list)
+        {
+            getcon();
+            OleDbTransaction tran = My_con.BeginTransaction();
+            try
+            {
+                foreach (SqlStrParameter item in list)
+                {
+                    OleDbCommand My_com = new OleDbCommand(item.SqlStr, My_con, tran);
+                    foreach (object value in item.Values)
+                    {
+                        My_com.Parameters.AddWithValue("?", value ?? "");
+                    }
+                    My_com.ExecuteNonQuery();
+                    My_com.Dispose();
+                }
+                tran.Commit();
+            }
+            catch
+            {
+                tran.Rollback();
+                throw;
+            }
+            finally
+            {
+                con_close();
+            }
         }
         /// <summary>
         /// 将数据库中的表格信息返回DataSet
@@ -477,6 +519,34 @@ namespace MyProject
             {
                 MessageBox.Show(e.ToString());
 
+            }
+        }
+        /// <summary>
+        /// 将数据库中信息读出，填入ComboBo对应项目中
+        /// </summary>
+        /// <param name="cobox">存储数据表明ComboBox的名称</param>
+        /// <param name="SQLstr">查询系统科目表时所需SQL语句</param>
+        /// <param name="col">读取系统数据中的列名</param>
+        public void KemuInfo(ComboBox cobox, string SQLstr, string col)
+        {
+            try
+            {
+                cobox.Items.Clear();
+                foreach (DataRow row in getDataTable(SQLstr).Rows)
+                {
+                    if (!string.IsNullOrEmpty(row[col].ToString()))
+                    {
+                        cobox.Items.Add(row[col].ToString());
+                    }
+                }
+                if (cobox.Items.Count > 0)
+                {
+                    cobox.Text = cobox.Items[0].ToString();
+                }
+            }
+            catch (Exception e)
+            {
+                MessageBox.Show(e.ToString());
             }
         }
         /// <summary>
@@ -1127,7 +1197,7 @@ namespace MyProject
             {
                 System.Net.NetworkInformation.Ping p1 = new System.Net.NetworkInformation.Ping();
                 System.Net.NetworkInformation.PingReply pr;
-                pr = p1.Send("203.0.113.10");
+                pr = p1.Send(Properties.Settings.Default.PingHost);
                 if (pr.Status == System.Net.NetworkInformation.IPStatus.Success)
                 {
                     return true;
@@ -1384,7 +1454,7 @@ namespace MyProject
                 if (openFileDialog.ShowDialog() == DialogResult.OK)
                 {
                     FileInfo info = new FileInfo(openFileDialog.FileName);
-                    float fileSize = info.Length / 1048576;
+                    float fileSize = info.Length / 1048576f;
                     if (fileSize > 3)
                     {
                         MessageBox.Show("图片大小不能超过3M,目前图片大小" + fileSize.ToString() + "M", "提示！");
@@ -1392,7 +1462,7 @@ namespace MyProject
                     }
                     string updatesql = "update "+str_tabel+" set 照片=? where id=?";
 
-                    OleDbConnection con = MyModule.getcon();
+                    OleDbConnection con = new MyModule().getcon();
 
                     OleDbCommand cmd = new OleDbCommand(updatesql, con);
 
@@ -1408,7 +1478,7 @@ namespace MyProject
                     br.Close();
                     upFileStream.Close();
                     upFileStream.Dispose();
-                    MyModule.con_close();
+                    new MyModule().con_close();
                     //把控件的图像控件更新
                     MyModule.SetPhoto(control, str_id, str_tabel);
                     return true;
@@ -1493,7 +1563,7 @@ namespace MyProject
             string updatesql = "update "+str_tabel+" set 照片=? where id=?";
 
 
-            OleDbConnection con = MyModule.getcon();
+            OleDbConnection con = new MyModule().getcon();
             OleDbCommand cmd = new OleDbCommand(updatesql, con);
 
             cmd.Parameters.AddWithValue("?", System.DBNull.Value);
@@ -1501,7 +1571,7 @@ namespace MyProject
 
             cmd.ExecuteNonQuery();
 
-            MyModule.con_close();
+            new MyModule().con_close();
             //更改控件图片
             if (boolsetimage)
             {

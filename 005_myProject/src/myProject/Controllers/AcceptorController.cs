@@ -104,7 +104,8 @@ namespace MyProject.Controllers
                 }
 
             }
-            return RedirectToAction("ViewDonors", "Acceptor");
+            ViewBag.blood = res;
+            return View("ViewDonors", list);
         }
         public ActionResult ViewDonors()
         {

@@ -29,7 +29,8 @@ namespace MyProject.Controllers
         {
             String name = Request["name"];
             String pass = Request["pass"];
-            abman.checkUser(name, pass);
+            if (!abman.checkUser(name, pass))
+                return RedirectToAction("Logi");
             return RedirectToAction("../Home/Index");
         }
 

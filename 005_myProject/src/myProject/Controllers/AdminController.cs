@@ -132,22 +132,22 @@ namespace myproject.Controllers
             if (emp.EmpName.Length <= 3)
             {
                 TempData["ustaffmsg"] = "Please enter Full Name!!!";
-                return RedirectToAction("Updatestaff", "Admin");
+                return RedirectToAction("Updatestaff", "Admin", new { id = emp.Emp_id });
             }
             else if (emp.Phone.Length <= 10)
             {
                 TempData["ustaffmsg"] = "Please enter correct phone number!!!";
-                return RedirectToAction("Updatestaff", "Admin");
+                return RedirectToAction("Updatestaff", "Admin", new { id = emp.Emp_id });
             }
             else if (!IsDigitsOnly(emp.Phone))
             {
                 TempData["ustaffmsg"] = "Please enter numbers in phone field!!!!";
-                return RedirectToAction("Updatestaff", "Admin");
+                return RedirectToAction("Updatestaff", "Admin", new { id = emp.Emp_id });
             }
             else if (emp.Gender == null)
             {
                 TempData["ustaffmsg"] = "Please choose Gender!!!!";
-                return RedirectToAction("Updatestaff", "Admin");
+                return RedirectToAction("Updatestaff", "Admin", new { id = emp.Emp_id });
             }
 
             db.Entry(emp).State = System.Data.EntityState.Modified;
@@ -358,17 +358,17 @@ namespace myproject.Controllers
             if (t.train_name.Length <= 3)
             {
                 TempData["utrainmsg"] = "Please enter Correct Name!!!";
-                return RedirectToAction("Updatetrain", "Admin");
+                return RedirectToAction("Updatetrain", "Admin", new { id = t.train_name });
             }
             else if(t.Seats <= 99)
             {
                 TempData["utrainmsg"] = "Please enter atleast 100 Seats!!!";
-                return RedirectToAction("Updatetrain", "Admin");
+                return RedirectToAction("Updatetrain", "Admin", new { id = t.train_name });
             }
             else if(t.Seats >= 201)
             {
                 TempData["utrainmsg"] = "Please enter atmost 200 Seats!!!";
-                return RedirectToAction("Updatetrain", "Admin");
+                return RedirectToAction("Updatetrain", "Admin", new { id = t.train_name });
             }
                 db.Entry(t).State = System.Data.EntityState.Modified;
                 db.SaveChanges();
@@ -435,7 +435,7 @@ namespace myproject.Controllers
             if (t.St_name.Length <= 3)
             {
                 TempData["ustatmsg"] = "Please enter Correct Name!!!";
-                return RedirectToAction("Updatestat", "Admin");
+                return RedirectToAction("Updatestat", "Admin", new { id = t.St_name });
             }
 
             db.Entry(t).State = System.Data.EntityState.Modified;
@@ -612,18 +612,18 @@ namespace myproject.Controllers
             if (t.Ariv_time.Length <= 4)
             {
                 TempData["uschedulemsg"] = "Please enter time in this format (17:00)!!!";
-                return RedirectToAction("Updateschedule", "Admin");
+                return RedirectToAction("Updateschedule", "Admin", new { id = t.Id });
             }
             else if (t.Depart_time.Length <= 4)
             {
                 TempData["uschedulemsg"] = "Please enter time in this format (17:00)!!!";
-                return RedirectToAction("Updateschedule", "Admin");
+                return RedirectToAction("Updateschedule", "Admin", new { id = t.Id });
             }
             var tr = db.Times.Where(e => e.tname.Equals(t.tname) && e.stn_name.Equals(t.stn_name) && e.Id != t.Id).FirstOrDefault();
             if (tr != null)
             {
                 TempData["uschedulemsg"] = "Schedule already added!!!";
-                return RedirectToAction("Updateschedule", "Admin");
+                return RedirectToAction("Updateschedule", "Admin", new { id = t.Id });
             }
 
             db.Entry(t).State = System.Data.EntityState.Modified;

@@ -99,7 +99,8 @@ namespace MyProject.Controllers
                 }
             }
 
-            return RedirectToAction("ViewRequests", "Donor");
+            ViewBag.blood = blood;
+            return View("ViewRequests", list);
         }
 
         public ActionResult ViewRequests()

@@ -234,16 +234,8 @@ namespace myproject.Controllers
                 return RedirectToAction("Pass", "Home");
             }
 
-            User log = new User();
-            log.Id = 1;
-            log.Username = name;
+            User log = db.Users.First(u => u.Username == name);
             log.Password = pass;
-            log.Role = "user";
-
-
-
-
-            db.Users.Add(log);
 
 
             db.SaveChanges();

@@ -109,12 +109,12 @@ namespace myproject.Controllers {
         public ActionResult Updatefare(Fare f) { // post request for update fare page to update fare.
             if (!IsDigitsOnly(f.fareRate)) { // chack fare when it is containing only digits.
                 TempData["ufaremsg"] = "Enter Fare in digits!!!!"; // store message in temporary data and return to the update fare.
-                return RedirectToAction("Updatefare", "Staff");
+                return RedirectToAction("Updatefare", "Staff", new { id = f.ReceiptId });
             }
-            Fare s = db.Fares.FirstOrDefault(e => e.source.Equals(f.source) && e.dest.Equals(f.dest) && e.Class.Equals(f.Class)); // check source, dest and class is already exit in Fare table.
+            Fare s = db.Fares.FirstOrDefault(e => e.source.Equals(f.source) && e.dest.Equals(f.dest) && e.Class.Equals(f.Class) && e.ReceiptId != f.ReceiptId); // check source, dest and class is already exit in another Fare row.
             if (s != null) { // check if fare already exists.
                 TempData["ufaremsg"] = "Fare already added!!!"; // store message in temporary data and return to the add fare.
-                return RedirectToAction("Updatefare", "Staff");
+                return RedirectToAction("Updatefare", "Staff", new { id = f.ReceiptId });
             }
             db.Entry(f).State = System.Data.EntityState.Modified; // update the fare if modified.
             db.SaveChanges(); // save object to the database.
@@ -255,7 +255,7 @@ namespace myproject.Controllers {
         public ActionResult updatest(Ticket t) { // post request for seats page to update seats.
             if (!IsDigitsOnly(t.Seat_Id.ToString())) { // chack total_seat when it is containing  only digits.
                 TempData["useatmsg"] = "Enter Seat in digits!!!!"; // store message in temporary data and return to the Update seat .
-                return RedirectToAction("Updateseat", "Staff");
+                return RedirectToAction("Updateseat", "Staff", new { id = t.Tid });
             }
             db.Entry(t).State = System.Data.EntityState.Modified; // update the seat if modified.
             db.SaveChanges(); // save object to the database.
@@ -320,7 +320,7 @@ namespace myproject.Controllers {
         public ActionResult updatesold(Soldticket t) { // post request for seats page to update seats.
             if (!IsDigitsOnly(t.Seat_Id.ToString())) { // chack total_seat when it is containing  only digits.
                 TempData["useatmsg"] = "Enter Seat in digits!!!!"; // store message in temporary data and return to the Update seat.
-                return RedirectToAction("Updatesold", "Staff");
+                return RedirectToAction("Updatesold", "Staff", new { id = t.Id });
             }
             db.Entry(t).State = System.Data.EntityState.Modified; // update the Soldticket if modified.
             db.SaveChanges(); // save object to the database.
@@ -388,13 +388,8 @@ namespace myproject.Controllers {
                 TempData["upassmsg"] = "Please enter same password!!!"; // store message in temporary data and return to the change password page.
                 return RedirectToAction("Pass", "Staff");
             }
-            User u = new User {
-                Id = 1, // assigning values to user class object.
-                Username = unm,
-                Password = pass,
-                Role = "staff"
-            };
-            db.Users.Add(u); // call the database.
+            User u = db.Users.First(x => x.Username == unm); // the logged-in user's row.
+            u.Password = pass; // change its password.
             db.SaveChanges(); // save object to the database.
             TempData["upassmsg"] = "Password Successfully Changed!! "; // store message in temporary data and return to the change password page.
             return RedirectToAction("Pass", "Home");

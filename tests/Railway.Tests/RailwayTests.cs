@@ -1,0 +1,66 @@
+using System.Text.RegularExpressions;
+using Xunit;
+
+namespace Railway.Tests
+{
+    public class RailwayTests : IClassFixture<RailwayServer>
+    {
+        readonly RailwayServer server;
+
+        public RailwayTests(RailwayServer server)
+        {
+            this.server = server;
+        }
+
+        Visitor Admin()
+        {
+            var admin = server.Visit();
+            Assert.EndsWith("/Admin/Homeindex", admin.Post("Home/checklogin", "Name", "admin", "Password", "admin"));
+            return admin;
+        }
+
+        [Fact]
+        public void Home_CustomerRegistersLogsInAndChangesPassword()
+        {
+            var customer = server.Visit();
+            Assert.EndsWith("/Home/login", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "pw12"));
+            Assert.Contains("Please Sign up", customer.Get("home/login"));
+            customer.Post("Home/saveregister", "Name", "Sara_Ali", "email", "sara@example.com", "Password", "pw12", "rePassword", "pw12", "Phone", "0300123", "selector", "Female");
+            Assert.Contains("Account Created", customer.Get("Home/Register"));
+            Assert.EndsWith("/", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "pw12"));
+            customer.Post("Home/upuser", "Username", "Sara_Ali", "Password", "newpw", "rPassword", "newpw");
+            Assert.Contains("Password Successfully Changed", customer.Get("Home/Pass"));
+            customer.Get("Home/Logout");
+            Assert.EndsWith("/Home/login", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "pw12"));
+            Assert.EndsWith("/", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "newpw"));
+        }
+
+        [Fact]
+        public void Admin_AddsATrainScheduleThatTheTimingsShow()
+        {
+            var admin = Admin();
+            Assert.EndsWith("/Admin/viewstat", admin.Post("Admin/Addst", "St_name", "Quetta", "noOfPlatform", "3"));
+            Assert.EndsWith("/Admin/viewtrain", admin.Post("Admin/Addtrain", "train_name", "Bolan Mail", "Status", "1", "Seats", "150"));
+            admin.Post("Admin/Trainschedule", "tname", "Bolan Mail", "stn_name", "Quetta", "Ariv_time", "17:00", "Depart_time", "17:20");
+            Assert.Contains("\"stn_name\":\"Quetta\"", admin.Get("Home/getTrainTimings/Bolan%20Mail"));
+            // A refused update goes back to the same train's form.
+            Assert.EndsWith("/Admin/Updatetrain/Bolan Mail", admin.Post("Admin/Updatetrain", "train_name", "Bolan Mail", "Status", "1", "Seats", "50"));
+            Assert.Contains("Please enter atleast 100 Seats", admin.Get("Admin/Updatetrain/Bolan%20Mail"));
+        }
+
+        [Fact]
+        public void Staff_AddsAFareAndChangesItsRate()
+        {
+            var admin = Admin();
+            admin.Post("Admin/create", "Emp_id", "E7", "EmpName", "Nadia_Shah", "Address", "Multan", "Phone", "03001234567", "Date_joined", "2024-02-01", "Gender", "Female");
+            admin.Post("Admin/Addst", "St_name", "Multan", "noOfPlatform", "4");
+            admin.Post("Admin/Addst", "St_name", "Peshawar", "noOfPlatform", "5");
+            var staff = server.Visit();
+            Assert.EndsWith("/Staff/Staffindex", staff.Post("Home/checklogin", "Name", "Nadia_Shah", "Password", "123"));
+            staff.Post("Staff/addFare", "source", "Multan", "dest", "Peshawar", "Class", "Economy", "tname", "0", "fareRate", "900");
+            var id = Regex.Match(staff.Get("staff/showfare"), @"/Staff/Updatefare/(\d+)").Groups[1].Value;
+            Assert.EndsWith("/Staff/showfare", staff.Post("Staff/Updatefare", "ReceiptId", id, "source", "Multan", "dest", "Peshawar", "Class", "Economy", "fareRate", "950"));
+            Assert.Contains("\"fareRate\":\"950\"", staff.Get("Home/getFare?fid=Multan&tid=Peshawar&cid=Economy"));
+        }
+    }
+}
