@@ -305,7 +305,7 @@ namespace MYproject.Controllers
             if (flag1)
                 ErrorMessage = "      " + obj.Teacher + " is not available at " + obj.Time + ".";
             if (flag2)
-                ErrorMessage = "* This Room  is not available at " + obj.Time + ".";
+                ErrorMessage += "* This Room  is not available at " + obj.Time + ".";
 
             if (flag2 == false && flag1 == false)
                 return true;

@@ -49,8 +49,6 @@ namespace MYproject.Controllers
             else if (id == "del")
             {
                 Batch b = new Batch();
-                // Loaded through this controller's own context, while BatchManager saves through
-                // its own, so the repository is handed an entity its context did not load.
                 b = db.Batches.Find(batch.id);
                 if (b != null)
                 {

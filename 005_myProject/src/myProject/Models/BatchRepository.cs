@@ -4,8 +4,8 @@ using System.Data.Entity;
 namespace MYproject.Models
 {
     /// <summary>
-    /// Each instance holds its own context, so entities passed in must be attached to it or
-    /// loadable by it.
+    /// Each instance holds its own context; a batch passed in is looked up there by its id, so
+    /// one loaded through another context serves.
     /// </summary>
     public class BatchRepository : IBatchRepository
     {
@@ -19,7 +19,7 @@ namespace MYproject.Models
 
         public void DelBatch(Batch batch)
         {
-            db.Batches.Remove(batch);
+            db.Batches.Remove(db.Batches.Find(batch.id));
             db.SaveChanges();
         }
 
@@ -29,7 +29,7 @@ namespace MYproject.Models
         /// </summary>
         public void EditBatch(Batch original, Batch batch)
         {
-            db.Entry(original).CurrentValues.SetValues(batch);
+            db.Entry(db.Batches.Find(original.id)).CurrentValues.SetValues(batch);
             db.SaveChanges();
         }
     }
