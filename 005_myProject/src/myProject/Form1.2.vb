@@ -42,12 +42,10 @@ Public Class Form1
 
         sPort.Close()
 
-        MyCapture.Stop()
-        MyCapture.Dispose()
+        MyCapture?.Stop()
+        MyCapture?.Dispose()
 
-        t.Abort()
-
-        sPort.Close()
+        t?.Abort()
 
 
     End Sub
