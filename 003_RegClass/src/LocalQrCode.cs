@@ -235,7 +235,7 @@ namespace RegClass
                 }
                 else
                 {
-                    x = 14 - i;
+                    x = i == 8 ? 7 : 14 - i;
                     y = 8;
                 }
                 matrix[x, y] = dark;

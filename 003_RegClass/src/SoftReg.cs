@@ -362,9 +362,9 @@ namespace RegClass
                 else
                 {
                     Frm_msg.show("提示", "试用次数已超过10次，请注册！", 1);
-                    Process.Start(url_taobao);
                     Form4 Regfrrom = new Form4();
                     Regfrrom.ShowDialog();
+                    Process.Start(url_taobao);
                 }
                 return num;
             }
