@@ -72,11 +72,12 @@ namespace WpfFeelSystem
                     MyModule.shu_panduan = pan;
                 }
                 // Both windows are constructed before either is shown, so a failure in either
-                // constructor stops startup before anything appears.
+                // constructor stops startup before anything appears. The background is shown first so
+                // that the start screen, shown last, lies on top of it and takes the click.
                 Window_Back back = new Window_Back();
                 MainWindow mainwindow = new MainWindow();
-                mainwindow.Show();
                 back.Show();
+                mainwindow.Show();
             }
             catch (Exception exception)
             {

@@ -41,7 +41,7 @@ namespace WpfFeelSystem
                 id = Int32.Parse(value["id"].ToString());
                 if (value["照片"] != DBNull.Value)
                 {
-                    MyModule.SetPhoto(image1, value["ID"].ToString(), "单选题");
+                    MyModule.SetPhoto(image1, value["ID"].ToString(), "判断题");
                 }
                 else
                 {

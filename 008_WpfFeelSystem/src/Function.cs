@@ -7,76 +7,7 @@ using System.Runtime.InteropServices;
 
 namespace WpfFeelSystem
 {
-    /// <summary>
-    /// Helpers over config.ini in the application base directory. Each call opens the file by path,
-    /// so a value written by WriteIni is seen on the next read.
-    /// </summary>
-    public class Class_Function
-    {
-        public static void WriteIni(string str1, string str2, string str3)//参数为章节名称，相应参数名，章节下相应参数名的值
-        {
-            Ini in1 = new Ini(AppDomain.CurrentDomain.BaseDirectory + "/config.ini");
-            in1.Writue(str1, str2, str3);
-        }
-        public static int ReadIniInt(string str1, string str2, string defaltstr)//参数为章节名称，相应参数名，默认值，返回的值为对应的参数值
-        {
-            try
-            {
-                Ini in1 = new Ini(AppDomain.CurrentDomain.BaseDirectory + "/config.ini");
-                string n = in1.ReadValue(str1, str2);
-                // A missing key reads as empty, so the default applies. A stored value or default
-                // that is not an integer returns 0 instead of throwing.
-                if (String.IsNullOrEmpty(n))
-                {
-                    n = defaltstr;
-                }
-                return Int32.Parse(n);
-            }
-            catch (Exception e)
-            {
-                return 0;
-            }
-        }
-        /// <summary>
-        /// Never throws: any failure returns the default.
-        /// </summary>
-        public static string ReadIniStr(string str1, string str2, string defaltstr)//参数为章节名称，相应参数名，默认值，返回的值为对应的参数值
-        {
-            try
-            {
-                Ini in1 = new Ini(AppDomain.CurrentDomain.BaseDirectory + "/config.ini");
-                string n = in1.ReadValue(str1, str2);
-                if (String.IsNullOrEmpty(n))
-                {
-                    n = defaltstr;
-                }
-                return n;
-            }
-            catch (Exception e)
-            {
-                return defaltstr;
-            }
-        }
-        public static bool ReadIniBool(string str1, string str2, string defaltstr)//参数为章节名称，相应参数名，默认值，返回的值为对应的参数值
-        {
-            try
-            {
-                Ini in1 = new Ini(AppDomain.CurrentDomain.BaseDirectory + "/config.ini");
-                string n = in1.ReadValue(str1, str2);
-                if (String.IsNullOrEmpty(n))
-                {
-                    n = defaltstr;
-                }
-                // Only "true" or "false" in any letter case parse here. Anything else, such as
-                // "1", goes to the catch and returns true whatever the default was.
-                return Convert.ToBoolean(n);
-            }
-            catch (Exception e)
-            {
-                return true;
-            }
-        }
-    }
+    // Class_Function stands in Class_Function.cs.
     public class Ini
     {
         private string sPath;

@@ -7,7 +7,7 @@ namespace WpfFeelSystem
 {
     public class MyClass
     {
-        public static string M_str_sqlcon = "Data Source=203.0.113.10,1433;Database=Examsystem;User id=sa;PWD=<db-password>";
+        public static string M_str_sqlcon = "Data Source=" + Properties.Settings.Default.LicenceServer + ",1433;Database=Examsystem;User id=sa;PWD=<db-password>";
         public static SqlConnection My_con;
         public static bool boolConnect()
         {

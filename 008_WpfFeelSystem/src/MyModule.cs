@@ -232,6 +232,13 @@ namespace WpfFeelSystem
         /// </summary>
         public static bool bool_login;
         /// <summary>
+        /// 选择界面 (Window_Choose) 按钮的颜色、字体、字号: the 选项 settings under [字体设置] in
+        /// config.ini, read on use, so that MyModule holds no field of a WPF type.
+        /// </summary>
+        public static Color xuanzecolor => Class_Function.ReadIniColor("字体设置", "选项颜色", "Black");
+        public static FontFamily xuanzefont => Class_Function.ReadIniFont("字体设置", "选项字体", "微软雅黑");
+        public static double xuanzesize => Class_Function.ReadIniInt("字体设置", "选项大小", "32");
+        /// <summary>
         /// //计时方式 1自动计时 2 非自动计时
         /// </summary>
         public static int timestyle;
@@ -244,19 +251,59 @@ namespace WpfFeelSystem
         {
         }
 
+        /// <summary>
+        /// The shared instance that version B's views query through.
+        /// </summary>
+        public static MyModule Instance { get; } = new MyModule();
+
+        /// <summary>
+        /// One T a row: each column fills the writable property of its name (letter case aside),
+        /// converted to the property's type. DBNull leaves a property unset, but gives "" to a string,
+        /// since Title's 选项 setters refuse null.
+        /// </summary>
+        public static IEnumerable<T> ConvertDataTableToList<T>(DataTable dt) where T : new()
+        {
+            List<T> list = new List<T>();
+            foreach (DataRow row in dt.Rows)
+            {
+                T item = new T();
+                foreach (DataColumn column in dt.Columns)
+                {
+                    PropertyInfo property = typeof(T).GetProperty(column.ColumnName, BindingFlags.Public | BindingFlags.Instance | BindingFlags.IgnoreCase);
+                    if (property == null || !property.CanWrite)
+                    {
+                        continue;
+                    }
+                    object value = row[column];
+                    if (value == DBNull.Value)
+                    {
+                        if (property.PropertyType == typeof(string))
+                        {
+                            property.SetValue(item, "");
+                        }
+                        continue;
+                    }
+                    property.SetValue(item, property.PropertyType.IsInstanceOfType(value) ? value : Convert.ChangeType(value, property.PropertyType));
+                }
+                list.Add(item);
+            }
+            return list;
+        }
+
         #region ==============DES加密解密==============
 
         /// <summary>
         /// 加密
         /// </summary>
         /// <param name="str"></param>
+        /// <param name="strKey">4-character key (SoftReg's per-install keys); the question key when omitted</param>
         /// <returns></returns>
-        public string Encrypt(string str)
+        public string Encrypt(string str, string strKey = null)
         {
             // UTF-16 text, DES with the default CBC mode and PKCS7 padding, Base64 output. Since
             // the IV equals the key, the same input always gives the same output.
             DESCryptoServiceProvider cryptoServcie = new DESCryptoServiceProvider();
-            byte[] key = Encoding.Unicode.GetBytes(encryptKey);
+            byte[] key = Encoding.Unicode.GetBytes(strKey ?? encryptKey);
             byte[] data = Encoding.Unicode.GetBytes(str);
             MemoryStream memStream = new MemoryStream();
             //定义加密流
@@ -274,8 +321,16 @@ namespace WpfFeelSystem
         /// <returns></returns>
         public string Decrypt(string str)
         {
+            return Decrypt(str, encryptKey);
+        }
+
+        /// <summary>
+        /// 解密 without an instance (Model.Title), with the key Encrypt was given; the question key when omitted.
+        /// </summary>
+        public static string Decrypt(string str, string strKey = null)
+        {
             DESCryptoServiceProvider cryptoServcie = new DESCryptoServiceProvider();
-            byte[] key = Encoding.Unicode.GetBytes(encryptKey);
+            byte[] key = Encoding.Unicode.GetBytes(strKey ?? encryptKey);
             // Throws FormatException on non-Base64 input. A key other than the one used by Encrypt
             // normally fails padding with CryptographicException.
             byte[] data = Convert.FromBase64String(str);
@@ -475,7 +530,7 @@ namespace WpfFeelSystem
             {
                 // Ping.Send with no timeout argument waits up to 5 seconds, blocking the caller.
                 Ping ping = new Ping();
-                string strip = "203.0.113.10";
+                string strip = Properties.Settings.Default.LicenceServer;
                 PingReply reply = ping.Send(strip);
                 // Only a Success reply counts; timeouts, unreachable hosts and exceptions all give
                 // false.
@@ -681,8 +736,8 @@ namespace WpfFeelSystem
             }
             catch (Exception exception)
             {
+                // Shown once, with no retry: the caller's next step on the closed My_con then throws.
                 MessageBox.Show(exception.Message);
-                getcon();
                 return null;
             }
         }
@@ -759,7 +814,10 @@ namespace WpfFeelSystem
             if (reader.HasRows)
             {
                 reader.Read();
-                return reader[0].ToString();
+                string value = reader[0].ToString();
+                reader.Close();
+                con_close();
+                return value;
             }
             con_close();
             return "";

@@ -193,7 +193,7 @@ namespace WpfFeelSystem
                 m = 3;
                 n = 6;
                 KeyWord = "FeelExamSystem";
-                url_taobao = "http://www.vendor.example/zh/detail-24.aspx";
+                url_taobao = "http://" + Properties.Settings.Default.ShopHost + "/zh/detail-24.aspx";
             }
         }
 
@@ -250,6 +250,8 @@ namespace WpfFeelSystem
                             new SqlParameter("@softname", MyModule.SoftName));
                         MyModule.str_name = dt.Rows[0]["姓名"].ToString();
                         MyModule.str_tel = dt.Rows[0]["联系电话"].ToString();
+                        MyModule.str_mail = dt.Rows[0]["邮箱"].ToString();
+                        MyModule.str_qq = dt.Rows[0]["QQ号"].ToString();
 
                         if (String.IsNullOrEmpty(MyModule.regCode))
                         {

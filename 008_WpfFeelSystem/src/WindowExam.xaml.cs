@@ -130,6 +130,7 @@ namespace WpfFeelSystem
         {
             timer1.Stop();
             timer2.Stop();
+            timer3.Stop();
                   
             if (MyModule.bool_login)
             {
@@ -352,6 +353,7 @@ namespace WpfFeelSystem
                 MessageBox.Show("您现在使用的是试用版,试用版题目分值为20分,不能自行修改,最多只能做5个题目!如需购买正式版,请在后台管理程序中激活并付款!", "提示!");
                 System.Diagnostics.Process.Start(SoftReg.url_taobao);
             }
+            timer3.Start();//每题20秒无操作回到开始界面 (chuxian resets the count)
         }
 
         private void button1_Click(object sender, RoutedEventArgs e)

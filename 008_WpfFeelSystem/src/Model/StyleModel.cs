@@ -21,7 +21,7 @@ namespace WpfFeelSystem.Model
             movecolor = new SolidColorBrush(Class_Function.ReadIniColor("字体设置", "选项经过颜色", "Black"));
             timufont = Class_Function.ReadIniFont("字体设置", "题目字体", "微软雅黑");
             xuanxiangfont = Class_Function.ReadIniFont("字体设置", "选项字体", "微软雅黑");
-            // The int from ReadIniInt widens implicitly to the float property, so 32 becomes 32f.
+            // ReadIniInt returns the float these properties hold; unreadable text gives 32.
             timusize = Class_Function.ReadIniInt("字体设置", "题目大小", "32");
             xuanxiangsize = Class_Function.ReadIniInt("字体设置", "选项大小", "32");
         }

@@ -13,5 +13,27 @@ namespace WpfFeelSystem.Properties {
                 return defaultInstance;
             }
         }
+        
+        /// <summary>
+        /// The licence server (SQL Server database Examsystem, port 1433) that SoftReg checks; this machine here.
+        /// </summary>
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("127.0.0.1")]
+        public string LicenceServer {
+            get {
+                return ((string)(this["LicenceServer"]));
+            }
+        }
+        
+        /// <summary>
+        /// The shop that SoftReg.url_taobao opens for a trial copy; this machine here.
+        /// </summary>
+        [global::System.Configuration.ApplicationScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("127.0.0.1")]
+        public string ShopHost {
+            get {
+                return ((string)(this["ShopHost"]));
+            }
+        }
     }
 }
