@@ -87,6 +87,7 @@ namespace ELREVEL.DATABASE
             {
                 // Columns are read by position, so this depends on the column order of tiku. Index
                 // 3 holds ID and 4 holds 题目已出, 13–18 are the RTF blobs, and 19–20 are 其它1/其它2.
+                currentRecord.Id = md.atoi(odrReader[3].ToString());
                 currentRecord.Term = odrReader[1].ToString();
                 currentRecord.Round = odrReader[2].ToString();
                 currentRecord.Type = odrReader[7].ToString();
@@ -110,12 +111,12 @@ namespace ELREVEL.DATABASE
                 // "A\r". The list readers store 答案内容 untrimmed.
                 currentRecord.CorrectAnswer = odrReader[6].ToString().Trim(new char[1] { '\n' });
 
-                if (currentRecord.msTitle1.Length > 0) currentRecord.tBox1.LoadFile(currentRecord.msTitle1, RichTextBoxStreamType.RichText);
-                if (currentRecord.msTitle2.Length > 0) currentRecord.tBox2.LoadFile(currentRecord.msTitle2, RichTextBoxStreamType.RichText);
-                if (currentRecord.msTitle3.Length > 0) currentRecord.tBox3.LoadFile(currentRecord.msTitle3, RichTextBoxStreamType.RichText);
-                if (currentRecord.msAnswer1.Length > 0) currentRecord.aBox1.LoadFile(currentRecord.msAnswer1, RichTextBoxStreamType.RichText);
-                if (currentRecord.msAnswer2.Length > 0) currentRecord.aBox2.LoadFile(currentRecord.msAnswer2, RichTextBoxStreamType.RichText);
-                if (currentRecord.msAnswer3.Length > 0) currentRecord.aBox3.LoadFile(currentRecord.msAnswer3, RichTextBoxStreamType.RichText);
+                if (currentRecord.msTitle1?.Length > 0) currentRecord.tBox1.LoadFile(currentRecord.msTitle1, RichTextBoxStreamType.RichText);
+                if (currentRecord.msTitle2?.Length > 0) currentRecord.tBox2.LoadFile(currentRecord.msTitle2, RichTextBoxStreamType.RichText);
+                if (currentRecord.msTitle3?.Length > 0) currentRecord.tBox3.LoadFile(currentRecord.msTitle3, RichTextBoxStreamType.RichText);
+                if (currentRecord.msAnswer1?.Length > 0) currentRecord.aBox1.LoadFile(currentRecord.msAnswer1, RichTextBoxStreamType.RichText);
+                if (currentRecord.msAnswer2?.Length > 0) currentRecord.aBox2.LoadFile(currentRecord.msAnswer2, RichTextBoxStreamType.RichText);
+                if (currentRecord.msAnswer3?.Length > 0) currentRecord.aBox3.LoadFile(currentRecord.msAnswer3, RichTextBoxStreamType.RichText);
 
                 // The second-screen copies take their RTF from the primary boxes after loading, so
                 // both screens show the same formatted text.
@@ -174,12 +175,12 @@ namespace ELREVEL.DATABASE
 
                     currentRecord.CorrectAnswer = rd[6].ToString().Trim(new char[1] { '\n' });
 
-                    if (currentRecord.msTitle1.Length > 0) currentRecord.tBox1.LoadFile(currentRecord.msTitle1, RichTextBoxStreamType.RichText);
-                    if (currentRecord.msTitle2.Length > 0) currentRecord.tBox2.LoadFile(currentRecord.msTitle2, RichTextBoxStreamType.RichText);
-                    if (currentRecord.msTitle3.Length > 0) currentRecord.tBox3.LoadFile(currentRecord.msTitle3, RichTextBoxStreamType.RichText);
-                    if (currentRecord.msAnswer1.Length > 0) currentRecord.aBox1.LoadFile(currentRecord.msAnswer1, RichTextBoxStreamType.RichText);
-                    if (currentRecord.msAnswer2.Length > 0) currentRecord.aBox2.LoadFile(currentRecord.msAnswer2, RichTextBoxStreamType.RichText);
-                    if (currentRecord.msAnswer3.Length > 0) currentRecord.aBox3.LoadFile(currentRecord.msAnswer3, RichTextBoxStreamType.RichText);
+                    if (currentRecord.msTitle1?.Length > 0) currentRecord.tBox1.LoadFile(currentRecord.msTitle1, RichTextBoxStreamType.RichText);
+                    if (currentRecord.msTitle2?.Length > 0) currentRecord.tBox2.LoadFile(currentRecord.msTitle2, RichTextBoxStreamType.RichText);
+                    if (currentRecord.msTitle3?.Length > 0) currentRecord.tBox3.LoadFile(currentRecord.msTitle3, RichTextBoxStreamType.RichText);
+                    if (currentRecord.msAnswer1?.Length > 0) currentRecord.aBox1.LoadFile(currentRecord.msAnswer1, RichTextBoxStreamType.RichText);
+                    if (currentRecord.msAnswer2?.Length > 0) currentRecord.aBox2.LoadFile(currentRecord.msAnswer2, RichTextBoxStreamType.RichText);
+                    if (currentRecord.msAnswer3?.Length > 0) currentRecord.aBox3.LoadFile(currentRecord.msAnswer3, RichTextBoxStreamType.RichText);
 
                     currentRecord.tBox1S2.Rtf = currentRecord.tBox1.Rtf;
                     currentRecord.tBox2S2.Rtf = currentRecord.tBox2.Rtf;
@@ -381,14 +382,14 @@ namespace ELREVEL.DATABASE
             odCommand.Parameters.AddWithValue("@timeQD", timeQD ?? "");
             odCommand.Parameters.AddWithValue("@timeDT", timeDT ?? "");
             odCommand.Parameters.AddWithValue("@shared", shared ?? "");
-            // Each rich box is saved as RTF into a stream, and the stream's buffer is stored in
+            // Each rich box is saved as RTF into a stream, and the stream's bytes are stored in
             // the OLE object column.
-            odCommand.Parameters.AddWithValue("@title1", GetMS(titile1).GetBuffer());
-            odCommand.Parameters.AddWithValue("@title2", GetMS(titile2).GetBuffer());
-            odCommand.Parameters.AddWithValue("@title3", GetMS(titile3).GetBuffer());
-            odCommand.Parameters.AddWithValue("@answer1", GetMS(answer1).GetBuffer());
-            odCommand.Parameters.AddWithValue("@answer2", GetMS(answer2).GetBuffer());
-            odCommand.Parameters.AddWithValue("@answer3", GetMS(answer3).GetBuffer());
+            odCommand.Parameters.AddWithValue("@title1", GetMS(titile1).ToArray());
+            odCommand.Parameters.AddWithValue("@title2", GetMS(titile2).ToArray());
+            odCommand.Parameters.AddWithValue("@title3", GetMS(titile3).ToArray());
+            odCommand.Parameters.AddWithValue("@answer1", GetMS(answer1).ToArray());
+            odCommand.Parameters.AddWithValue("@answer2", GetMS(answer2).ToArray());
+            odCommand.Parameters.AddWithValue("@answer3", GetMS(answer3).ToArray());
             odCommand.Parameters.AddWithValue("@other1", other1 ?? "");
             odCommand.Parameters.AddWithValue("@other2", other2 ?? "");
 
@@ -422,12 +423,12 @@ namespace ELREVEL.DATABASE
             odCommand.Parameters.AddWithValue("@item7", minus);
             odCommand.Parameters.AddWithValue("@item8", timeQD);
             odCommand.Parameters.AddWithValue("@item9", timeDT);
-            odCommand.Parameters.AddWithValue("@item10", GetMS(titile1).GetBuffer());
-            odCommand.Parameters.AddWithValue("@item11", GetMS(titile2).GetBuffer());
-            odCommand.Parameters.AddWithValue("@item12", GetMS(titile3).GetBuffer());
-            odCommand.Parameters.AddWithValue("@item13", GetMS(answer1).GetBuffer());
-            odCommand.Parameters.AddWithValue("@item14", GetMS(answer2).GetBuffer());
-            odCommand.Parameters.AddWithValue("@item15", GetMS(answer3).GetBuffer());
+            odCommand.Parameters.AddWithValue("@item10", GetMS(titile1).ToArray());
+            odCommand.Parameters.AddWithValue("@item11", GetMS(titile2).ToArray());
+            odCommand.Parameters.AddWithValue("@item12", GetMS(titile3).ToArray());
+            odCommand.Parameters.AddWithValue("@item13", GetMS(answer1).ToArray());
+            odCommand.Parameters.AddWithValue("@item14", GetMS(answer2).ToArray());
+            odCommand.Parameters.AddWithValue("@item15", GetMS(answer3).ToArray());
             odCommand.Parameters.AddWithValue("@item16", other1);
             odCommand.Parameters.AddWithValue("@item17", other2);
             odCommand.Parameters.AddWithValue("@item18", id ?? "");
@@ -462,8 +463,8 @@ namespace ELREVEL.DATABASE
                 OleDbCommand comm = conn.CreateCommand();
                 // For any other dispMode, every question in the term and round is deleted.
                 string tmpStr = "delete from tiku where 期数=@term and 环节=@round";
-                if (dispMode == "未出题目") tmpStr = "select * from tiku where 期数=@term and 环节=@round and 题目已出='否'";
-                if (dispMode == "已出题目") tmpStr = "select * from tiku where 期数=@term and 环节=@round and 题目已出='是'";
+                if (dispMode == "未出题目") tmpStr = "delete from tiku where 期数=@term and 环节=@round and 题目已出='否'";
+                if (dispMode == "已出题目") tmpStr = "delete from tiku where 期数=@term and 环节=@round and 题目已出='是'";
                 comm = new OleDbCommand(tmpStr, conn);
                 comm.Parameters.AddWithValue("@term", term ?? "");
                 comm.Parameters.AddWithValue("@round", round ?? "");
@@ -590,8 +591,8 @@ namespace ELREVEL.DATABASE
         }
 
         /// <summary>
-        /// SaveFile leaves the stream positioned at its end. Callers here read the buffer directly,
-        /// not from the position.
+        /// SaveFile leaves the stream positioned at its end. Callers here take its bytes with
+        /// ToArray, not from the position.
         /// </summary>
         public MemoryStream GetMS(RichTextBox rb)
         {
@@ -752,8 +753,7 @@ namespace ELREVEL.DATABASE
             Round = @"";
             Term = @"";
             Shared = @"";
-            // -1 marks "no record loaded". The instance GetOneRecd never assigns Id, so after it
-            // runs Id stays -1. Only the static overload sets it.
+            // -1 marks "no record loaded"; both GetOneRecd overloads set it for the row they load.
             Id = -1;
 
             // The streams are null until a reader assigns them from a non-null column.

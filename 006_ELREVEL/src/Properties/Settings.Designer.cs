@@ -12,5 +12,27 @@ namespace ELREVEL.Properties {
                 return defaultInstance;
             }
         }
+        
+        [global::System.Configuration.UserScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("tiku.db")]
+        public string DbFile {
+            get {
+                return ((string)(this["DbFile"]));
+            }
+            set {
+                this["DbFile"] = value;
+            }
+        }
+        
+        [global::System.Configuration.UserScopedSettingAttribute()]
+        [global::System.Configuration.DefaultSettingValueAttribute("")]
+        public string PackFile {
+            get {
+                return ((string)(this["PackFile"]));
+            }
+            set {
+                this["PackFile"] = value;
+            }
+        }
     }
 }

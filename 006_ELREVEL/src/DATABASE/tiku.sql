@@ -1,0 +1,23 @@
+CREATE TABLE tiku (
+  编号 INTEGER PRIMARY KEY,
+  期数 TEXT,
+  环节 TEXT,
+  ID INTEGER,
+  题目已出 TEXT,
+  题目内容 TEXT,
+  答案内容 TEXT,
+  题目类型 TEXT,
+  分数加 TEXT,
+  分数减 TEXT,
+  抢答时间 TEXT,
+  答题时间 TEXT,
+  题目共享 TEXT,
+  题目内容1 BLOB,
+  题目内容2 BLOB,
+  题目内容3 BLOB,
+  答案内容1 BLOB,
+  答案内容2 BLOB,
+  答案内容3 BLOB,
+  其它1 TEXT,
+  其它2 TEXT
+);
