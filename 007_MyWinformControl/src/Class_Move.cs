@@ -159,10 +159,10 @@ namespace MyWinformControl
             if (t.GetType().Name == "Control_Score") {
                 Control_Score d = (Control_Score)t;
                 // Uses Location again, which already holds the clamped value.
-                DataClass.Class_Function.WriteIni(d.StrSign.ToString() + "代表队", "left" + d.xuhao.ToString(), t.Location.X.ToString());//保存控件的水平位置坐标
-                DataClass.Class_Function.WriteIni(d.StrSign.ToString() + "代表队", "top" + d.xuhao.ToString(), t.Location.Y.ToString());//保存控件的垂直位置坐标
-                DataClass.Class_Function.WriteIni(d.StrSign.ToString() + "代表队", "width", t.Width.ToString());//保存控件的宽度
-                DataClass.Class_Function.WriteIni(d.StrSign.ToString() + "代表队", "height", t.Height.ToString());//保存控件的高度                
+                DataClass.Class_Function.WriteIni(d.StrSign, "left" + d.xuhao.ToString(), t.Location.X.ToString());//保存控件的水平位置坐标
+                DataClass.Class_Function.WriteIni(d.StrSign, "top" + d.xuhao.ToString(), t.Location.Y.ToString());//保存控件的垂直位置坐标
+                DataClass.Class_Function.WriteIni(d.StrSign, "width", t.Width.ToString());//保存控件的宽度
+                DataClass.Class_Function.WriteIni(d.StrSign, "height", t.Height.ToString());//保存控件的高度                
             }
             if (t.GetType().Name == "DataGridView")
             {

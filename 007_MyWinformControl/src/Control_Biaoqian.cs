@@ -490,7 +490,7 @@ namespace MyWinformControl
                 // tile sits directly on the form. A 1024-wide form and a 705-wide tile give 159.
                 int int_left = (this.ParentForm.Size.Width - this.Width) / 2;
                 this.Location = new System.Drawing.Point(int_left, this.Location.Y);
-                Class_Function.WriteIni(this.StrSign, "left", this.Location.X.ToString());
+                Class_Function.WriteIni(this.StrSign, xuhao != 0 ? "left" + xuhao : "left", this.Location.X.ToString());
             }
 
         }
@@ -501,7 +501,7 @@ namespace MyWinformControl
             // This requires ParentForm to be set. The saved value is the computed top.
             int int_top = (this.ParentForm.Size.Height - this.Height) / 2;
             this.Location = new System.Drawing.Point(this.Location.X, int_top);
-            Class_Function.WriteIni(this.StrSign, "top", int_top.ToString());
+            Class_Function.WriteIni(this.StrSign, xuhao != 0 ? "top" + xuhao : "top", int_top.ToString());
 
         }
 

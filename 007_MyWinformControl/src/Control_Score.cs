@@ -96,6 +96,7 @@ namespace MyWinformControl
             MyControlPublicVar.strbiaoshi = MyControlPublicVar.lab.Tag.ToString();
             MyControlPublicVar.id_backimg = MyControlPublicVar.control.Tag.ToString();
             MyControlPublicVar.controlxuhao = 0;
+            MyControlPublicVar.controltitleid = null;
             MyControlPublicVar.toolbar.cbbold.Enabled = true;
             MyControlPublicVar.toolbar.cbitalic.Enabled = true;
             MyControlPublicVar.toolbar.cbunderline.Enabled = true;
@@ -150,7 +151,8 @@ namespace MyWinformControl
         private Class_Move move;
         private void Control_Pw_Load(object sender, EventArgs e)
         {
-            move = new Class_Move(ParentForm);
+            // While editing, the mouse handlers are bound to the current move, so it is kept.
+            if (!_bool_Edit) move = new Class_Move(ParentForm);
             //注册事件
             if (!MyControlPublicVar.bool_start)
             {
@@ -273,12 +275,12 @@ namespace MyWinformControl
         #region 自由设置文本属性
         private void 设置姓名字体ToolStripMenuItem_Click(object sender, EventArgs e)
         {
-            Class_Function.SetFont("代表队", "字体", Lb_Name);
+            Class_Function.SetFont("代表队名称", "字体", Lb_Name);
         }
 
         private void 设置姓名颜色ToolStripMenuItem_Click(object sender, EventArgs e)
         {
-            Class_Function.SetColor("代表队", "颜色", this.Lb_Name);
+            Class_Function.SetColor("代表队名称", "颜色", this.Lb_Name);
         }
         private void 更换姓名底图ToolStripMenuItem_Click(object sender, EventArgs e)
         {
@@ -378,6 +380,7 @@ namespace MyWinformControl
             ID = int.Parse(row["id"].ToString());
             //现在取分数
             tb_score.Text = row["得分"].ToString();
+            double.TryParse(tb_score.Text, out _str_score);
             xuhao = int_xuhao;
         }
         /// <summary>
@@ -392,6 +395,7 @@ namespace MyWinformControl
             {
                 return;
             }
+            StrSign = _format1.Directory;
             Size = _format1.size;
             Location = _format1.loc;
             Format(_format2, this.panel2, this.Lb_Name);

@@ -23,7 +23,7 @@ namespace MyWinformControl
 
         private void Control_Pw_Load(object sender, System.EventArgs e)
         {
-            this.move = new Class_Move(this.ParentForm);
+            if (!this._bool_Edit) this.move = new Class_Move(this.ParentForm);
         }
     
         DataClass.MyModule MyMc = new DataClass.MyModule();

@@ -12,6 +12,12 @@ namespace MyWinformControl
         public ToolTarForm()
         {
             InitializeComponent();
+            // Mono sizes an auto-sized ToolStripTextBox to its text (an empty box gets no width): keep the designer's size.
+            foreach (ToolStripTextBox box in new[] { txt_width, txt_height, txt_hor, txt_ver, txt_geshu, txt_liejianju, txt_hangjianju })
+            {
+                box.AutoSize = false;
+                box.Width = 40;
+            }
             // These three boxes re-run the grid layout on every text change, not only on losing
             // focus. Every edit that parses moves and saves all listed controls at once.
             txt_geshu.TextChanged += new EventHandler(txtbox_lostfocus);

@@ -278,12 +278,12 @@ namespace MyProject
 
         private void 设置姓名字体ToolStripMenuItem_Click(object sender, EventArgs e)
         {
-            DataClass.Class_Function.SetFont("评委", "字体", Lb_Name);
+            DataClass.Class_Function.SetFont("评委姓名", "字体", Lb_Name);
         }
 
         private void 设置姓名颜色ToolStripMenuItem_Click(object sender, EventArgs e)
         {
-            DataClass.Class_Function.SetColor("评委", "颜色", Lb_Name);
+            DataClass.Class_Function.SetColor("评委姓名", "颜色", Lb_Name);
         }
         private void 设置分数字体ToolStripMenuItem_Click(object sender, EventArgs e)
         {

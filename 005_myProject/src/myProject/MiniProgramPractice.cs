@@ -182,7 +182,7 @@ namespace MyProject
 
     public static class MiniProgramPracticeEntry
     {
-        public static async Task UploadCurrentSubjectAsync(IWin32Window owner, string subject)
+        public static async System.Threading.Tasks.Task UploadCurrentSubjectAsync(IWin32Window owner, string subject)
         {
             if (string.IsNullOrWhiteSpace(subject))
             {
@@ -238,10 +238,9 @@ namespace MyProject
         private int countdownSeconds;
 
         /// <summary>
-        /// Always the default address. Any ApiBaseUrl stored in the config is not used for the
-        /// login requests made here.
+        /// The configured address (config.ini [小程序刷题] ApiBaseUrl) used for the login requests made here.
         /// </summary>
-        public string ApiBaseUrl => MiniProgramPracticeConfig.DefaultApiBaseUrl;
+        public string ApiBaseUrl { get; }
         public string Phone => txtPhone.Text.Trim();
         public string SmsCode => txtSmsCode.Text.Trim();
 
@@ -254,6 +253,7 @@ namespace MyProject
             MinimizeBox = false;
             ClientSize = new Size(420, 175);
             Font = new Font("微软雅黑", 9F);
+            ApiBaseUrl = config.ApiBaseUrl;
 
             var lblPhone = CreateLabel("手机号：", 20, 25);
             txtPhone = CreateTextBox(100, 22, 170);

@@ -37,7 +37,7 @@ namespace MyProject
             };
         }
 
-        public async Task SendLoginSmsCodeAsync(string phone, string captchaId, string captchaValue)
+        public async System.Threading.Tasks.Task SendLoginSmsCodeAsync(string phone, string captchaId, string captchaValue)
         {
             var payload = new
             {

@@ -18,7 +18,22 @@ namespace MyProject
         public static Control control = null;
         public static string strbiaoshi;
         public static string id_backimg;
-        public static ToolTarForm toolbar;
+        /// <summary>
+        /// The layout toolbar that the focus handlers fill: made and shown when first needed.
+        /// </summary>
+        public static ToolTarForm toolbar
+        {
+            get
+            {
+                if (_toolbar == null || _toolbar.IsDisposed)
+                {
+                    new ToolTarForm().Show();
+                }
+                return _toolbar;
+            }
+            set { _toolbar = value; }
+        }
+        private static ToolTarForm _toolbar;
         public static Size size;
         public static int controlxuhao = 0;
         public static int Imgsize = 200;

@@ -720,8 +720,8 @@ namespace MyProject
                 InitData();
                 // ID and 照片 stay hidden but must remain in the data, because selection reads ID
                 // and the preview reads 照片.
-                dg.Columns["ID"].Visible = false;
-                dg.Columns["照片"].Visible = false;
+                dg.Columns["id"].Visible = false;
+                if (dg.Columns.Contains("照片")) dg.Columns["照片"].Visible = false;
                 dataGridView4.AllowUserToAddRows = false;
                 dataGridView5.AllowUserToAddRows = false;
                 dataGridView3.AllowUserToAddRows = false;
@@ -735,19 +735,19 @@ namespace MyProject
                 dataGridView2.Columns["是否选择"].ReadOnly = false;
                 datagridviewCheckboxHeaderCell = new datagridviewCheckboxHeaderCell();
                 datagridviewCheckboxHeaderCell.OnCheckBoxClicked += ch_OnCheckBoxClicked;
-                (dataGridView3.Columns["col1"] as DataGridViewCheckBoxColumn).HeaderCell = datagridviewCheckboxHeaderCell;
-                (dataGridView3.Columns["col1"] as DataGridViewCheckBoxColumn).HeaderText = "";
-                dataGridView3.Columns["col1"].ReadOnly = false;
+                (dataGridView3.Columns["Col1"] as DataGridViewCheckBoxColumn).HeaderCell = datagridviewCheckboxHeaderCell;
+                (dataGridView3.Columns["Col1"] as DataGridViewCheckBoxColumn).HeaderText = "";
+                dataGridView3.Columns["Col1"].ReadOnly = false;
                 datagridviewCheckboxHeaderCell = new datagridviewCheckboxHeaderCell();
                 datagridviewCheckboxHeaderCell.OnCheckBoxClicked += ch_OnCheckBoxClicked;
-                (dataGridView4.Columns["col2"] as DataGridViewCheckBoxColumn).HeaderCell = datagridviewCheckboxHeaderCell;
-                (dataGridView4.Columns["col2"] as DataGridViewCheckBoxColumn).HeaderText = "";
-                dataGridView4.Columns["col2"].ReadOnly = false;
+                (dataGridView4.Columns["Col2"] as DataGridViewCheckBoxColumn).HeaderCell = datagridviewCheckboxHeaderCell;
+                (dataGridView4.Columns["Col2"] as DataGridViewCheckBoxColumn).HeaderText = "";
+                dataGridView4.Columns["Col2"].ReadOnly = false;
                 datagridviewCheckboxHeaderCell = new datagridviewCheckboxHeaderCell();
                 datagridviewCheckboxHeaderCell.OnCheckBoxClicked += ch_OnCheckBoxClicked;
-                (dataGridView5.Columns["col3"] as DataGridViewCheckBoxColumn).HeaderCell = datagridviewCheckboxHeaderCell;
-                (dataGridView5.Columns["col3"] as DataGridViewCheckBoxColumn).HeaderText = "";
-                dataGridView5.Columns["col3"].ReadOnly = false;
+                (dataGridView5.Columns["Col3"] as DataGridViewCheckBoxColumn).HeaderCell = datagridviewCheckboxHeaderCell;
+                (dataGridView5.Columns["Col3"] as DataGridViewCheckBoxColumn).HeaderText = "";
+                dataGridView5.Columns["Col3"].ReadOnly = false;
             }
             catch (Exception ex)
             {
@@ -928,12 +928,12 @@ namespace MyProject
                     return;
                 }
 
-                id_timu = int.Parse(nn["ID", rowIndex].Value.ToString());
+                id_timu = int.Parse(nn["id", rowIndex].Value.ToString());
                 xuhao.Text = dtTemp.Rows[rowIndex]["序号"].ToString();
                 ti.Text = dtTemp.Rows[rowIndex]["题目"].ToString();
                 daan.Text = dtTemp.Rows[rowIndex]["答案"].ToString();
                 jiexi.Text = dtTemp.Rows[rowIndex]["解析"].ToString();
-                // Only the choice tabs (flag 0 and 1) select 选项1 to 选项4. Reading them on the other
+                // Only the choice tabs (flag 0 and 1) select 选项1 to 选项5. Reading them on the other
                 // tabs would fail because those columns are not there.
                 if (flag < 2)
                 {
@@ -941,13 +941,11 @@ namespace MyProject
                     xuanxiang2.Text = dtTemp.Rows[rowIndex]["选项2"].ToString();
                     xuanxiang3.Text = dtTemp.Rows[rowIndex]["选项3"].ToString();
                     xuanxiang4.Text = dtTemp.Rows[rowIndex]["选项4"].ToString();
+                    xuanxiang5.Text = dtTemp.Rows[rowIndex]["选项5"].ToString();
                 }
 
-                // 选项5 is read only on the multiple-choice tab here, even though the single-choice
-                // query also selects it.
                 if (flag == 1)
                 {
-                    xuanxiang5.Text = dtTemp.Rows[rowIndex]["选项5"].ToString();
                     xuanxiang6.Text = dtTemp.Rows[rowIndex]["选项6"].ToString();
                 }
 
@@ -1216,7 +1214,7 @@ namespace MyProject
                 foreach (DataGridViewRow row in dg.Rows)
                 {
                     int result;
-                    int.TryParse(row.Cells["ID"].Value.ToString(), out result);
+                    int.TryParse(row.Cells["id"].Value.ToString(), out result);
                     bool result2 = false;
                     if (bool.TryParse(row.Cells[0].Value.ToString(), out result2) && result2)
                     {
@@ -1381,6 +1379,8 @@ namespace MyProject
                 DataTable dataTable = (DataTable)dg.DataSource;
                 dataTable.Rows.Clear();
                 dg.DataSource = dataTable;
+                dt.Rows.Clear();
+                InitData();
                 empty();
             }
         }
@@ -1856,8 +1856,8 @@ namespace MyProject
 
         private void TitleManage_Load(object sender, EventArgs e)
         {
-            // The saved splitter position is applied only when DesignMode is true.
-            if (DesignMode)
+            // The saved splitter position is applied at run time.
+            if (!DesignMode)
             {
                 splitContainer1.SplitterDistance = Class_Function.ReadIniInt("系统设置", "导航栏宽度", "321");
             }
@@ -3098,6 +3098,7 @@ namespace MyProject
             this.dataGridView3.Size = new System.Drawing.Size(949, 258);
             this.dataGridView3.TabIndex = 1;
             this.dataGridView3.CellEnter += new System.Windows.Forms.DataGridViewCellEventHandler(this.dataGridView2_CellEnter);
+            this.dataGridView3.KeyDown += new System.Windows.Forms.KeyEventHandler(this.dataGridView4_KeyDown);
             // 
             // Col1
             // 
@@ -3248,6 +3249,7 @@ namespace MyProject
             this.dataGridView4.Size = new System.Drawing.Size(949, 258);
             this.dataGridView4.TabIndex = 1;
             this.dataGridView4.CellEnter += new System.Windows.Forms.DataGridViewCellEventHandler(this.dataGridView2_CellEnter);
+            this.dataGridView4.KeyDown += new System.Windows.Forms.KeyEventHandler(this.dataGridView4_KeyDown);
             // 
             // Col2
             // 
@@ -3343,6 +3345,7 @@ namespace MyProject
             this.dataGridView5.Size = new System.Drawing.Size(955, 264);
             this.dataGridView5.TabIndex = 2;
             this.dataGridView5.CellEnter += new System.Windows.Forms.DataGridViewCellEventHandler(this.dataGridView2_CellEnter);
+            this.dataGridView5.KeyDown += new System.Windows.Forms.KeyEventHandler(this.dataGridView4_KeyDown);
             // 
             // Col3
             // 

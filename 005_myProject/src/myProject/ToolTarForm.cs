@@ -11,6 +11,7 @@ namespace MyProject
         public ToolTarForm()
         {
             InitializeComponent();
+            MyProjectPublicVar.toolbar = this;
             // Installed families are appended after the four names filled in by the designer, so
             // those names can appear twice in the list.
             GetFontString(cbFamily);
@@ -734,9 +735,8 @@ namespace MyProject
 
         private void ToolTarForm_FormClosing(object sender, FormClosingEventArgs e)
         {
-            // Closing is always cancelled here, so this window's close button never closes or
-            // disposes it.
-            e.Cancel = true;
+            // The close button never closes or disposes this window; closing the application does.
+            e.Cancel = e.CloseReason == CloseReason.UserClosing;
         }
 
         private void ToolTarForm_Activated(object sender, EventArgs e)
