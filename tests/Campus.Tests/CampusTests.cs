@@ -1,10 +1,17 @@
 using System;
 using System.Linq;
 using System.Text.RegularExpressions;
+using WebApps.Tests;
 using Xunit;
 
 namespace Campus.Tests
 {
+    /// <summary>The built campus app, served from a temporary copy on a fresh database.</summary>
+    public sealed class CampusServer : WebAppServer
+    {
+        public CampusServer() : base("Campus", "campus.sql", extra: "Scripts", ready: "Account/Login") { }
+    }
+
     public class CampusTests : IClassFixture<CampusServer>
     {
         readonly CampusServer server;

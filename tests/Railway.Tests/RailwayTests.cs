@@ -1,8 +1,15 @@
 using System.Text.RegularExpressions;
+using WebApps.Tests;
 using Xunit;
 
 namespace Railway.Tests
 {
+    /// <summary>The built railway app, served from a temporary copy on a fresh database.</summary>
+    public sealed class RailwayServer : WebAppServer
+    {
+        public RailwayServer() : base("Railway", "rms.sql") { }
+    }
+
     public class RailwayTests : IClassFixture<RailwayServer>
     {
         readonly RailwayServer server;
