@@ -94,11 +94,11 @@ namespace TorviVo
                 LogHelper.softname = RegClass.PublicRegVar.SoftName = "顶伯网络版考试系统管理端";
                 MyModule.SoftVersion = TorviVo.Properties.Resources.Version;
                 toolStripStatusLabel8.Text = MyModule.SoftVersion;
-                MyModule.UpdateUrl = "http://203.0.113.10/TorviVo/";
+                MyModule.UpdateUrl = TorviVo.Properties.Settings.Default.UpdateUrl;
                 MyModule.DownLoadUrl = "http://download.example/ExamManageSystem.msi";
                 RegClass.SoftReg softreg = new RegClass.SoftReg();
                 RegClass.PublicRegVar.boolreg = softreg.CheckReg();
-                LogHelper.softname = RegClass.PublicRegVar.orderid;
+                LogHelper.orderid = RegClass.PublicRegVar.orderid;
                 if (!RegClass.PublicRegVar.boolreg)
                 {
                     // The trial allows 10 uses; if tishi returns 3, the title reads 7 remaining.
@@ -229,8 +229,7 @@ namespace TorviVo
 
         private void Frm_main_FormClosed(object sender, FormClosedEventArgs e)
         {
-            // Exiting the application also closes modeless windows, such as the subject window
-            // opened with Show.
+            // Exiting the application also closes any windows still open.
             Application.Exit();
         }
 
@@ -268,7 +267,7 @@ namespace TorviVo
                 return;
             }
             project pj = new project("科目", "科目", "科目管理");
-            pj.Show();
+            pj.ShowDialog();
             MyMc.KemuInfo(cmb_kemu, "select distinct 科目 from 科目 where 组别='" + CommonClass.ManageNumber + "'", 0);
         }
 

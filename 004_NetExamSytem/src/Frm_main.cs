@@ -104,7 +104,7 @@ namespace NetExamSytem
             LogHelper.softname = PublicRegVar.SoftName = "顶伯网络版考试系统客户端";//日志记录部分
             MyModule.softversion = Properties.Resources.Version;
             this.toolStripStatusLabel8.Text = MyModule.softversion;
-            MyModule.UpdateUrl = "http://203.0.113.10/NetExamSytem/";
+            MyModule.UpdateUrl = Properties.Settings.Default.UpdateUrl;
             MyModule.DownLoadUrl = "http://www.exam-soft.example/DbnetexamSystem.msi";
 
             SoftReg reg = new SoftReg();
