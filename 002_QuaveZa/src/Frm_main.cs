@@ -52,7 +52,7 @@ namespace QuaveZa
         {
                 MyModule.UserType = "单机版用户";
                 MyModule.SoftName = "明远单机版考试系统";
-                MyModule.UpdateUrl = "http://203.0.113.10/Examsystem/";
+                MyModule.UpdateUrl = ExamSystem.Properties.Settings.Default.UpdateUrl;
 
                 SoftReg reg = new SoftReg();
                 MyModule.boolreg = reg.CheckReg();

@@ -33,6 +33,14 @@ namespace RegClass
             Load += Form4_Load;
         }
 
+        /// <summary>
+        /// The dialog with the licence's term in days (the standalone edition's 软件注册 asks for 360).
+        /// </summary>
+        public Form4(double days) : this()
+        {
+            Text += "（有效期" + days + "天）";
+        }
+
         private void Form4_Load(object sender, EventArgs e)
         {
             if (string.IsNullOrEmpty(PublicRegVar.machineCode))

@@ -81,6 +81,11 @@ namespace RegClass
                         m = 6; n = 7; KeyWord = "standalone";
                         break;
                     }
+                case "明远单机版考试系统":
+                    {
+                        m = 6; n = 7; KeyWord = "standalone";
+                        break;
+                    }
                 case "顶伯网络版考试系统客户端":
                     {
                         m = 13; n = 2; KeyWord = "net";
@@ -337,7 +342,7 @@ namespace RegClass
 
         public int tishi()//提示使用次数
         {
-            int num;
+            int num = 0;
             try
             {
                 num = (int)Registry.GetValue(@"HKEY_LOCAL_MACHINE\SOFTWARE\angel", "UseTime", 0);
@@ -371,7 +376,7 @@ namespace RegClass
             catch (Exception ex)
             { DialogUtil.Tip(ex);
                 DataClass.Utils.LogHelper.AppendLog(ex);
-                return 0;
+                return num;
             }
         }
 

@@ -120,6 +120,9 @@ namespace MyProject
                     break; case "顶伯单机版考试系统":
                     m = 6; n = 7; KeyWord = "standalone";
                     url_taobao = "http://www.vendor.example/zh/detail-14.aspx";
+                    break; case "明远单机版考试系统":
+                    m = 6; n = 7; KeyWord = "standalone";
+                    url_taobao = MyModule.DownLoadUrl;
                     break; case "顶伯网络版考试系统客户端":
                     m = 13; n = 2; KeyWord = "net";
                     url_taobao = "http://www.vendor.example/zh/detail-19.aspx";
@@ -222,7 +225,7 @@ namespace MyProject
         /// <returns></returns>
         public int tishi()
         {
-            int usetime;
+            int usetime = 0;
             try
             {
 
@@ -247,11 +250,11 @@ namespace MyProject
                 {
 
                     MessageBox.Show("试用次数已到", "警告");
-                    Process.Start(url_taobao);
                     Form4 f4 = new Form4();
                     f4.ShowDialog();//跳转到重新注册
                     MyModule.exit = true;
                     Application.Exit();
+                    Process.Start(url_taobao);
                     
                 }
                 return usetime;
@@ -259,7 +262,7 @@ namespace MyProject
             catch (Exception exi)
             {
                 MessageBox.Show(exi.ToString(), "使用次数提示信息：");
-                return 0;
+                return usetime;
             }
         }
         #region 获得机器码
