@@ -19,7 +19,7 @@ namespace MyProject
             if (loaded == CommonClass.kemu && types.Count > 0) return;
             loaded = CommonClass.kemu;
             NewPaper("顺序练习");
-            foreach (string tixing in Types) AddType(tixing, NetQuery.Table("select * from 题库 where 科目=? and 题型=? order by 序号, id", kemu, tixing), 1);
+            foreach (string tixing in Types) AddType(tixing, new MyModule().getParamDataTable("select * from 题库 where 科目=? and 题型=? order by 序号, id", kemu, tixing), 1);
             lb_info.Text = Begin(0) ? "顺序练习：" + kemu : "该科目的题库中还没有题目";
         }
     }

@@ -20,7 +20,7 @@ namespace MyProject
         public void ini()
         {
             if (InProgress) return;
-            tasks = NetQuery.Table("select * from 考试任务 where 组别=? and 科目=? order by id", CommonClass.ManageNumber, CommonClass.kemu);
+            tasks = new MyModule().getParamDataTable("select * from 考试任务 where 组别=? and 科目=? order by id", CommonClass.ManageNumber, CommonClass.kemu);
             cmb_choice.Items.Clear();
             foreach (DataRow row in tasks.Rows) cmb_choice.Items.Add(row["任务名称"] + "（" + row["考试时间"] + "分钟）");
             if (tasks.Rows.Count > 0) cmb_choice.SelectedIndex = 0;

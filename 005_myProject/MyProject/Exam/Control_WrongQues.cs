@@ -21,7 +21,7 @@ namespace MyProject
         public void ini()
         {
             if (InProgress) return;
-            papers = NetQuery.Table("select a.考试编号, a.考试类型, a.考试结束时间, count(b.id) as 错题数 from 考试信息 a inner join 试卷 b on a.考试编号=b.考试编号" +
+            papers = new MyModule().getParamDataTable("select a.考试编号, a.考试类型, a.考试结束时间, count(b.id) as 错题数 from 考试信息 a inner join 试卷 b on a.考试编号=b.考试编号" +
                 " where a.姓名=? and a.科目=? and (b.所选答案 is null or b.所选答案<>b.答案) group by a.考试编号, a.考试类型, a.考试结束时间 order by a.考试结束时间 desc",
                 CommonClass.Names, CommonClass.kemu);
             cmb_choice.Items.Clear();
@@ -38,7 +38,7 @@ namespace MyProject
             bianhao = MyModule.bianhao = papers.Rows[cmb_choice.SelectedIndex]["考试编号"].ToString();
             foreach (string tixing in Types)
             {
-                AddType(tixing, NetQuery.Table("select b.题目id, b.题目, b.答案, b.选项1, b.选项2, b.选项3, b.选项4, b.选项5, b.选项6, t.解析 from 试卷 b" +
+                AddType(tixing, new MyModule().getParamDataTable("select b.题目id, b.题目, b.答案, b.选项1, b.选项2, b.选项3, b.选项4, b.选项5, b.选项6, t.解析 from 试卷 b" +
                     " left join 题库 t on t.id=b.题目id where b.考试编号=? and b.题型=? and (b.所选答案 is null or b.所选答案<>b.答案) order by b.序号", bianhao, tixing), 1);
             }
             Begin(0);

@@ -64,7 +64,7 @@ namespace MyProject
         /// <summary>Questions of one type drawn at random from 题库.</summary>
         internal static DataTable Draw(string kemu, string tixing, int count)
         {
-            return NetQuery.Table("select top " + count + " * from 题库 where 科目=? and 题型=? " + CommonClass.TitleRandom, kemu, tixing);
+            return new MyModule().getParamDataTable("select top " + count + " * from 题库 where 科目=? and 题型=? " + CommonClass.TitleRandom, kemu, tixing);
         }
 
         protected void NewPaper(string mode)

@@ -23,7 +23,7 @@ namespace MyProject
             try
             {
                 const string wrong = "case when ltrim(rtrim(coalesce(b.所选答案,'')))<>ltrim(rtrim(coalesce(b.答案,''))) then 1 else 0 end";
-                dgv.DataSource = NetQuery.Table("select b.题型,b.题目,b.答案,count(*) as 作答次数,sum(" + wrong + ") as 错误次数"
+                dgv.DataSource = new MyModule().getParamDataTable("select b.题型,b.题目,b.答案,count(*) as 作答次数,sum(" + wrong + ") as 错误次数"
                     + " from 试卷 b inner join 考试信息 a on a.考试编号=b.考试编号 where a.科目=? and a.组别=?"
                     + " group by b.题目id,b.题型,b.题目,b.答案 having sum(" + wrong + ")>0 order by sum(" + wrong + ") desc,b.题型",
                     CommonClass.kemu, CommonClass.ManageNumber);

@@ -69,7 +69,7 @@ namespace MyProject
         {
             try
             {
-                dgv.DataSource = NetQuery.Table("select id,任务名称,单选题数量,单选题分数,多选题数量,多选题分数,判断题数量,判断题分数,填空题数量,填空题分数,考试时间,及格分数"
+                dgv.DataSource = new MyModule().getParamDataTable("select id,任务名称,单选题数量,单选题分数,多选题数量,多选题分数,判断题数量,判断题分数,填空题数量,填空题分数,考试时间,及格分数"
                     + " from 考试任务 where 组别=? and 科目=? order by id", CommonClass.ManageNumber, CommonClass.kemu);
             }
             catch (Exception er)
@@ -88,7 +88,7 @@ namespace MyProject
             int total = 0;
             foreach (int n in shu) total += n;
             if (total == 0) return "请至少设置一道题！";
-            if (NetQuery.Table("select id from 考试任务 where 组别=? and 科目=? and 任务名称=?", CommonClass.ManageNumber, CommonClass.kemu, name).Rows.Count > 0)
+            if (new MyModule().getParamDataTable("select id from 考试任务 where 组别=? and 科目=? and 任务名称=?", CommonClass.ManageNumber, CommonClass.kemu, name).Rows.Count > 0)
                 return "该任务名称已存在！";
             MyMc.getsqlcom("insert into 考试任务 (组别,科目,任务名称,单选题数量,单选题分数,多选题数量,多选题分数,判断题数量,判断题分数,填空题数量,填空题分数,考试时间,及格分数)"
                 + " values (?,?,?,?,?,?,?,?,?,?,?,?,?)", CommonClass.ManageNumber, CommonClass.kemu, name,

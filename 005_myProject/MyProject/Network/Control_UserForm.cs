@@ -30,7 +30,7 @@ namespace MyProject
             try
             {
                 lb_tip.Text = "勾选可参加科目“" + CommonClass.kemu + "”考试的人员";
-                DataTable dt = NetQuery.Table("select u.序号,u.用户名,(select count(*) from 用户科目 k where k.userid=u.序号 and k.kemuid=?) as 科目数"
+                DataTable dt = new MyModule().getParamDataTable("select u.序号,u.用户名,(select count(*) from 用户科目 k where k.userid=u.序号 and k.kemuid=?) as 科目数"
                     + " from 用户信息 u where u.组别=? order by u.序号", KemuId(), CommonClass.ManageNumber);
                 dt.Columns.Add("参加本科目", typeof(bool));
                 foreach (DataRow row in dt.Rows)
@@ -65,7 +65,7 @@ namespace MyProject
 
         private long KemuId()
         {
-            DataTable dt = NetQuery.Table("select 序号 from 科目 where 科目=? and 组别=?", CommonClass.kemu, CommonClass.ManageNumber);
+            DataTable dt = new MyModule().getParamDataTable("select 序号 from 科目 where 科目=? and 组别=?", CommonClass.kemu, CommonClass.ManageNumber);
             return dt.Rows.Count > 0 ? Convert.ToInt64(dt.Rows[0][0]) : -1;
         }
 

@@ -35,7 +35,7 @@ namespace MyProject
                     who = CommonClass.Names;
                 }
                 sql += " order by id desc";
-                dgv.DataSource = who == null ? NetQuery.Table(sql, CommonClass.kemu) : NetQuery.Table(sql, CommonClass.kemu, who);
+                dgv.DataSource = who == null ? new MyModule().getParamDataTable(sql, CommonClass.kemu) : new MyModule().getParamDataTable(sql, CommonClass.kemu, who);
             }
             catch (Exception er)
             {

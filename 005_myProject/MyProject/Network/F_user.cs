@@ -42,7 +42,7 @@ namespace MyProject
         public string AddUser(string name, string password)
         {
             if (string.IsNullOrEmpty(name) || string.IsNullOrEmpty(password)) return "请输入用户名和密码！";
-            if (NetQuery.Table("select 序号 from " + table + " where 用户名=?", name).Rows.Count > 0) return "用户“" + name + "”已存在！";
+            if (new MyModule().getParamDataTable("select 序号 from " + table + " where 用户名=?", name).Rows.Count > 0) return "用户“" + name + "”已存在！";
             MyMc.getsqlcom("insert into " + table + " (用户名,密码,组别) values (?,?,?)", name, password, CommonClass.ManageNumber);
             return null;
         }

@@ -47,7 +47,7 @@ namespace MyProject
         public List<string> Names()
         {
             List<string> names = new List<string>();
-            foreach (DataRow row in NetQuery.Table("select " + column + " from " + table + " where coalesce(组别,'')=?", Group).Rows)
+            foreach (DataRow row in new MyModule().getParamDataTable("select " + column + " from " + table + " where coalesce(组别,'')=?", Group).Rows)
             {
                 names.Add(row[0].ToString());
             }

@@ -459,7 +459,7 @@ namespace DataClass
         /// <param name="SQLstr"></param>
         /// <param name="values">按顺序对应SQL语句中的?参数</param>
         /// <returns></returns>
-        private DataTable getParamDataTable(string SQLstr, params object[] values)
+        public DataTable getParamDataTable(string SQLstr, params object[] values)
         {
             getcon();
             OleDbDataAdapter da = new OleDbDataAdapter(SQLstr, My_con);
