@@ -1,6 +1,6 @@
 // Stand-in for Paway.Windows.Forms.ToolBar and ToolItem (third-party skin library, not served): a
-// row of image-and-text items; clicking an item raises Click and then selects it, raising
-// SelectedIndexChanged when the index changes. Items with Visible = false are not drawn.
+// row of image-and-text items; pressing the mouse on an item selects it, raising SelectedIndexChanged
+// when the index changes, before the click raises Click. Items with Visible = false are not drawn.
 using System;
 using System.Collections.ObjectModel;
 using System.Drawing;
@@ -97,9 +97,9 @@ namespace Paway.Windows.Forms
             }
         }
 
-        protected override void OnMouseClick(MouseEventArgs e)
+        protected override void OnMouseDown(MouseEventArgs e)
         {
-            base.OnMouseClick(e);
+            base.OnMouseDown(e);
             for (int i = 0; i < Items.Count; i++)
                 if (ItemBounds(i).Contains(e.Location))
                     SelectedIndex = i;

@@ -116,12 +116,17 @@ namespace TorviVo.Tests
         }
 
         [Fact]
-        public void ConfigWithoutSuchDatabaseIsRefused()
+        public void ConfigWithoutSuchDatabaseIsRefusedAndChangesNothing()
         {
+            Assert.True(FormConfig.Save("127.0.0.1", "DbNetExamSytem", "pw"));
+            string con = MyModule.m_str_sqlcon;
+            string[] ini = Keys.Select(k => Class_Function.ReadIniStr("系统设置", k)).ToArray();
             bool opened = true;
-            List<string> seen = Answering(() => opened = FormConfig.Save("127.0.0.1", "NoSuchDb", "pw"));
+            List<string> seen = Answering(() => opened = FormConfig.Save("127.0.0.1", "NoSuchDb", "pw2"));
             Assert.False(opened);
             Assert.Single(seen); // the connection's error message
+            Assert.Equal(con, MyModule.m_str_sqlcon);
+            Assert.Equal(ini, Keys.Select(k => Class_Function.ReadIniStr("系统设置", k)));
         }
 
         [Fact]

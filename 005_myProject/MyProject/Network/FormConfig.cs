@@ -8,7 +8,7 @@ namespace MyProject
     /// <summary>
     /// 网络参数配置: the database server, database name and password, kept in config.ini (系统设置: ip地址,
     /// 数据库名称 and 数据库, the last two encrypted, as the main forms read them). OK saves them, points the
-    /// connection at them and closes only when it opens.
+    /// connection at them and closes only when it opens; a setting that does not open changes nothing.
     /// </summary>
     public class FormConfig : Form
     {
@@ -31,8 +31,8 @@ namespace MyProject
             Controls.Add(tb_ip);
             Controls.Add(tb_db);
             Controls.Add(tb_pwd);
-            Button bt_ok = new Button { Text = "确定", Location = new Point(110, 128), Width = 90 };
-            Button bt_cancel = new Button { Text = "取消", Location = new Point(220, 128), Width = 90, DialogResult = DialogResult.Cancel };
+            Button bt_ok = new Button { Text = "确定", Location = new Point(110, 128), Size = new Size(90, 28) };
+            Button bt_cancel = new Button { Text = "取消", Location = new Point(220, 128), Size = new Size(90, 28), DialogResult = DialogResult.Cancel };
             bt_ok.Click += bt_ok_Click;
             Controls.Add(bt_ok);
             Controls.Add(bt_cancel);
@@ -46,18 +46,25 @@ namespace MyProject
         }
 
         /// <summary>
-        /// Writes the three settings, points MyModule's connection at them and tells whether it opens.
+        /// Points MyModule's connection at the three settings and tells whether it opens; only then writes them,
+        /// else the connection is put back as it was.
         /// </summary>
         public static bool Save(string ip, string database, string password)
         {
-            Class_Function.WriteIni("系统设置", "ip地址", ip);
-            Class_Function.WriteIni("系统设置", "数据库名称", EncryptStr.Encrypt(database));
-            Class_Function.WriteIni("系统设置", "数据库", EncryptStr.Encrypt(password));
+            string before = MyModule.m_str_sqlcon;
             MyModule.m_str_sqlcon = "Provider=sqloledb;Data Source=" + ip + ",1433;Database=" + database + ";User id=sa;PWD=" + password + "";
             MyModule MyMc = new MyModule();
             bool ok = MyMc.getcon() != null;
             MyMc.con_close();
-            return ok;
+            if (!ok)
+            {
+                MyModule.m_str_sqlcon = before;
+                return false;
+            }
+            Class_Function.WriteIni("系统设置", "ip地址", ip);
+            Class_Function.WriteIni("系统设置", "数据库名称", EncryptStr.Encrypt(database));
+            Class_Function.WriteIni("系统设置", "数据库", EncryptStr.Encrypt(password));
+            return true;
         }
 
         private void bt_ok_Click(object sender, EventArgs e)
