@@ -6,8 +6,8 @@ namespace QuaveZa
     static class Program
     {
         /// <summary>
-        /// The standalone edition's start: the download page that the trial prompt opens, the product that
-        /// RegClass's registration dialog (Form4) registers, then the main form.
+        /// The standalone edition's start: the download page that the trial prompt opens, the product name that
+        /// the registration dialog (Form4) shows, then the main form.
         /// </summary>
         [STAThread]
         static void Main()

@@ -41,21 +41,34 @@ namespace RegClass
             Text += "（有效期" + days + "天）";
         }
 
-        private void Form4_Load(object sender, EventArgs e)
+        /// <summary>The machine code that the start-up check of this program uses.</summary>
+        protected virtual string MachineCode()
         {
             if (string.IsNullOrEmpty(PublicRegVar.machineCode))
                 PublicRegVar.machineCode = softreg.getMNum();
-            txt_mnum.Text = PublicRegVar.machineCode;
-            pic_qr.Image = LocalQrCode.CreateImage("软件名称：" + PublicRegVar.SoftName + " 机器码：" + PublicRegVar.machineCode, 4, 2);
+            return PublicRegVar.machineCode;
+        }
+
+        /// <summary>Checks a non-empty code against the machine code; a right one is stored and sets the registered flag.</summary>
+        protected virtual bool Register(string code)
+        {
+            if (code != softreg.getRNum(PublicRegVar.machineCode).Trim()) return false;
+            softreg.Reg_Write(code);
+            PublicRegVar.boolreg = true;
+            return true;
+        }
+
+        private void Form4_Load(object sender, EventArgs e)
+        {
+            txt_mnum.Text = MachineCode();
+            pic_qr.Image = LocalQrCode.CreateImage("软件名称：" + PublicRegVar.SoftName + " 机器码：" + txt_mnum.Text, 4, 2);
         }
 
         private void bt_reg_Click(object sender, EventArgs e)
         {
             string code = txt_rnum.Text.Trim();
-            if (code != "" && code == softreg.getRNum(PublicRegVar.machineCode).Trim())
+            if (code != "" && Register(code))
             {
-                softreg.Reg_Write(code);
-                PublicRegVar.boolreg = true;
                 Frm_msg.show("提示！", "注册成功，感谢您的支持！", 1);
                 DialogResult = DialogResult.OK;
             }

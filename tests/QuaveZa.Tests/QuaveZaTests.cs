@@ -112,6 +112,27 @@ namespace QuaveZa.Tests
         }
 
         [Fact]
+        public void Registration_shows_the_machine_code_of_the_start_up_check_and_refuses_a_wrong_key()
+        {
+            MyModule.SoftName = "明远单机版考试系统"; // as Frm_main_Load sets it
+            var codes = new List<string>();
+            List<string> texts = Answering(() => Click("bt_zhuce_Click"), null, f =>
+            {
+                if (f is Form4)
+                {
+                    TextBox[] boxes = All(f).OfType<TextBox>().ToArray();
+                    codes.Add(boxes[0].Text);
+                    boxes[1].Text = "0123456789ABCDEFGHIJKLM";
+                    All(f).OfType<Button>().First(b => b.Text == "注  册").PerformClick();
+                }
+                f.Close();
+            });
+            Assert.Equal(new[] { new SoftReg().getMNum() }, codes);
+            Assert.Contains("注册码错误，请核对后重新输入！", texts);
+            Assert.False(MyModule.boolreg);
+        }
+
+        [Fact]
         public void Subject_management_is_modal_and_the_combo_is_refilled_after_it()
         {
             ComboBox kemu = Field<ComboBox>(form, "cmb_kemu");
