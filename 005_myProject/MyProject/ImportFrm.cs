@@ -32,7 +32,7 @@ namespace MyProject
             FormBorderStyle = FormBorderStyle.FixedDialog;
             MaximizeBox = MinimizeBox = false;
             StartPosition = FormStartPosition.CenterParent;
-            Button bt_file = new Button { Text = "浏览...", Location = new Point(350, 178), Width = 78 };
+            Button bt_file = new Button { Text = "浏览...", Location = new Point(350, 178), Size = new Size(78, 28) };
             Button bt_import = new Button { Text = "导  入", Location = new Point(170, 215), Size = new Size(100, 30) };
             bt_file.Click += (s, e) =>
             {

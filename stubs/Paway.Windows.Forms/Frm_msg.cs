@@ -17,10 +17,10 @@ namespace Paway.Windows.Forms
             using (Form form = new Form { Text = title, Size = size, StartPosition = FormStartPosition.CenterScreen, FormBorderStyle = FormBorderStyle.FixedDialog, MinimizeBox = false, MaximizeBox = false, ShowInTaskbar = false })
             {
                 FlowLayoutPanel buttons = new FlowLayoutPanel { Dock = DockStyle.Bottom, Height = 36, FlowDirection = FlowDirection.RightToLeft };
-                Button ok = new Button { Text = "确定", DialogResult = DialogResult.OK };
+                Button ok = new Button { Text = "确定", DialogResult = DialogResult.OK, Height = 28 };
                 if (mode == 2)
                 {
-                    Button cancel = new Button { Text = "取消", DialogResult = DialogResult.Cancel };
+                    Button cancel = new Button { Text = "取消", DialogResult = DialogResult.Cancel, Height = 28 };
                     buttons.Controls.Add(cancel);
                     form.CancelButton = cancel;
                 }
@@ -28,6 +28,7 @@ namespace Paway.Windows.Forms
                 form.AcceptButton = ok;
                 form.Controls.Add(new Label { Text = text, Dock = DockStyle.Fill, TextAlign = ContentAlignment.MiddleCenter, Padding = new Padding(8) });
                 form.Controls.Add(buttons);
+                form.ActiveControl = ok;
                 return form.ShowDialog() == DialogResult.OK;
             }
         }

@@ -34,7 +34,7 @@ namespace MyProject
             EventHandler[] clicks = { bt_add_Click, bt_change_Click, bt_del_Click, (s, e) => Close() };
             for (int i = 0; i < texts.Length; i++)
             {
-                Button bt = new Button { Text = texts[i], Location = new Point(225, 50 + 40 * i), Width = 150 };
+                Button bt = new Button { Text = texts[i], Location = new Point(225, 50 + 40 * i), Size = new Size(150, 28) };
                 bt.Click += clicks[i];
                 Controls.Add(bt);
             }

@@ -31,11 +31,11 @@ Public Class FindDialog
         Dim lblFind As New Label With {.Text = "検索する文字列:", .Location = New Point(8, 12), .AutoSize = True}
         txtFind.SetBounds(100, 9, 220, 20)
         btnNext.Text = "次を検索"
-        btnNext.SetBounds(84, 40, 75, 24)
+        btnNext.SetBounds(84, 40, 75, 28)
         btnPrev.Text = "前を検索"
-        btnPrev.SetBounds(165, 40, 75, 24)
+        btnPrev.SetBounds(165, 40, 75, 28)
         btnClose.Text = "閉じる"
-        btnClose.SetBounds(246, 40, 75, 24)
+        btnClose.SetBounds(246, 40, 75, 28)
         Me.Controls.AddRange(New Control() {lblFind, txtFind, btnNext, btnPrev, btnClose})
         Me.AcceptButton = btnNext
         Me.CancelButton = btnClose

@@ -10,7 +10,10 @@ Public Class ImageViewer
     Public WriteOnly Property ImageFile() As String
         Set(ByVal value As String)
             If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
-            PictureBox1.Image = Image.FromFile(value)
+            ' A copy: Mono draws a JPEG from Image.FromFile blank here.
+            Using img As Image = Image.FromFile(value)
+                PictureBox1.Image = New Bitmap(img)
+            End Using
             Me.Text = "元のサイズで表示 : " + System.IO.Path.GetFileName(value)
             ' The window fits the picture, up to the screen's working area; larger ones scroll.
             Dim area As Rectangle = Screen.PrimaryScreen.WorkingArea

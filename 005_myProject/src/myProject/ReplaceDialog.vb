@@ -39,8 +39,8 @@ Public Class ReplaceDialog
         Dim lblReplace As New Label With {.Text = "置換後の文字列:", .Location = New Point(8, 40), .AutoSize = True}
         txtFind.SetBounds(100, 9, 220, 20)
         txtReplace.SetBounds(100, 37, 220, 20)
-        Dim btnOK As New Button With {.Text = "置換", .DialogResult = DialogResult.OK, .Location = New Point(164, 68)}
-        Dim btnCancel As New Button With {.Text = "キャンセル", .DialogResult = DialogResult.Cancel, .Location = New Point(245, 68)}
+        Dim btnOK As New Button With {.Text = "置換", .DialogResult = DialogResult.OK, .Location = New Point(164, 68), .Size = New Size(75, 28)}
+        Dim btnCancel As New Button With {.Text = "キャンセル", .DialogResult = DialogResult.Cancel, .Location = New Point(245, 68), .Size = New Size(75, 28)}
         Me.Controls.AddRange(New Control() {lblFind, txtFind, lblReplace, txtReplace, btnOK, btnCancel})
         Me.AcceptButton = btnOK
         Me.CancelButton = btnCancel

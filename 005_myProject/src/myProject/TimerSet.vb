@@ -34,10 +34,10 @@ Public Class TimerSet
         lblState.SetBounds(12, 40, 220, 20)
         btnOK.Text = "OK"
         btnOK.DialogResult = DialogResult.OK
-        btnOK.SetBounds(72, 66, 75, 24)
+        btnOK.SetBounds(72, 66, 75, 28)
         btnCancel.Text = "キャンセル"
         btnCancel.DialogResult = DialogResult.Cancel
-        btnCancel.SetBounds(155, 66, 75, 24)
+        btnCancel.SetBounds(155, 66, 75, 28)
         Me.Controls.AddRange(New Control() {numMinutes, lblMinutes, lblState, btnOK, btnCancel})
         Me.AcceptButton = btnOK
         Me.CancelButton = btnCancel
