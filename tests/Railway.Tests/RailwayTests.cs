@@ -1,4 +1,8 @@
+using System;
+using System.Diagnostics;
+using System.Net.Sockets;
 using System.Text.RegularExpressions;
+using System.Threading;
 using WebApps.Tests;
 using Xunit;
 
@@ -40,6 +44,42 @@ namespace Railway.Tests
             customer.Get("Home/Logout");
             Assert.EndsWith("/Home/login", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "pw12"));
             Assert.EndsWith("/", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "newpw"));
+        }
+
+        /// <summary>Does a step with Debian's aiosmtpd on the app's mail server (Web.config Smtp*) and returns what it printed.</summary>
+        static string Mail(Action step)
+        {
+            var smtp = Process.Start(new ProcessStartInfo("/usr/bin/python3", "-u -m aiosmtpd -n -l 127.0.0.1:2525") { UseShellExecute = false, RedirectStandardOutput = true });
+            for (var until = DateTime.Now.AddSeconds(30); ; Thread.Sleep(200))
+                try { new TcpClient("127.0.0.1", 2525).Dispose(); break; }
+                catch (SocketException) when (DateTime.Now < until) { }
+            try { step(); }
+            finally { smtp.Kill(); }
+            return smtp.StandardOutput.ReadToEnd();
+        }
+
+        [Fact]
+        public void Home_ContactMailsTheMessage()
+        {
+            var customer = server.Visit();
+            customer.Post("Home/saveregister", "Name", "Omar_Khan", "email", "omar@example.com", "Password", "pw34", "rePassword", "pw34", "Phone", "0300456", "selector", "Male");
+            var mail = Mail(() => customer.Post("Home/Cont", "uname", "Omar", "email", "omar@example.com", "subject", "Late train", "message", "The 5 pm train was late."));
+            Assert.Contains("Message sent!", customer.Get("Home/Contact"));
+            Assert.Contains("Subject: Late train Send by omar@example.com", mail);
+            Assert.Contains("The 5 pm train was late.", mail);
+        }
+
+        [Fact]
+        public void Home_ForgotPasswordMailsTheCustomersLogin()
+        {
+            var customer = server.Visit();
+            customer.Post("Home/saveregister", "Name", "Hina_Raza", "email", "hina@example.com", "Password", "pw56", "rePassword", "pw56", "Phone", "0300789", "selector", "Female");
+            var mail = Mail(() => customer.Post("Home/forgetpass", "Email", "hina@example.com"));
+            Assert.Contains("Your Password details sent to your Email Account!", customer.Get("Home/fpass"));
+            Assert.Contains("To: hina@example.com", mail);
+            Assert.Contains("Your Username: Hina_Raza<br/><br/>Your Password: pw56", mail);
+            customer.Post("Home/forgetpass", "Email", "nobody@example.com");
+            Assert.Contains("Email not exist!", customer.Get("Home/fpass"));
         }
 
         [Fact]

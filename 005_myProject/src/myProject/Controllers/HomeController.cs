@@ -535,7 +535,7 @@ namespace myproject.Controllers
                 {
                     if (send != null)
                     {
-                        //Send mail to gmail
+                        //Send mail through the mail server that Web.config names
                         MailMessage msg = new MailMessage();
                         msg.From = new MailAddress("railway.desk@mail.example");
                         msg.To.Add("railway.desk@mail.example");
@@ -544,10 +544,10 @@ namespace myproject.Controllers
                         msg.IsBodyHtml = true;
 
                         SmtpClient client = new SmtpClient();
-                        client.Host = "smtp.gmail.com";
-                        client.Port = 587;
+                        client.Host = System.Configuration.ConfigurationManager.AppSettings["SmtpHost"];
+                        client.Port = int.Parse(System.Configuration.ConfigurationManager.AppSettings["SmtpPort"]);
                         client.Credentials = new NetworkCredential("railway.desk@mail.example", "SMTP_PASSWORD_PLACEHOLDER");
-                        client.EnableSsl = true;
+                        client.EnableSsl = bool.Parse(System.Configuration.ConfigurationManager.AppSettings["SmtpSsl"]);
                         client.Send(msg);
 
                         TempData["msg"] = "Message sent!";
@@ -598,7 +598,7 @@ namespace myproject.Controllers
                 
                 if (send != null)
                 {
-                    //Send mail to gmail
+                    //Send mail through the mail server that Web.config names
                     MailMessage msg = new MailMessage();
                     msg.From = new MailAddress("railway.desk@mail.example");
                     msg.To.Add(send.Email);
@@ -611,10 +611,10 @@ namespace myproject.Controllers
                     msg.IsBodyHtml = true;
 
                     SmtpClient client = new SmtpClient();
-                    client.Host = "smtp.gmail.com";
-                    client.Port = 587;
+                    client.Host = System.Configuration.ConfigurationManager.AppSettings["SmtpHost"];
+                    client.Port = int.Parse(System.Configuration.ConfigurationManager.AppSettings["SmtpPort"]);
                     client.Credentials = new NetworkCredential("railway.desk@mail.example", "SMTP_PASSWORD_PLACEHOLDER");
-                    client.EnableSsl = true;
+                    client.EnableSsl = bool.Parse(System.Configuration.ConfigurationManager.AppSettings["SmtpSsl"]);
                     client.Send(msg);
                     TempData["msg"] = "Your Password details sent to your Email Account!";
                     return RedirectToAction("fpass");
