@@ -143,7 +143,7 @@ Public Class Form1
         For Each c In New ArrayList(PicsContainer.Controls)
             If c.tag = "eye" Then
                 PicsContainer.Controls.Remove(c)
-                c.visible = False
+                c.Dispose()
             End If
         Next
         If Number <= 0 Then
