@@ -14,7 +14,9 @@ namespace MyProject
 
         protected override string MachineCode()
         {
-            return MyModule.machineCode = softreg.getMNum();
+            if (string.IsNullOrEmpty(MyModule.machineCode))
+                MyModule.machineCode = softreg.getMNum();
+            return MyModule.machineCode;
         }
 
         protected override bool Register(string code)
