@@ -4,9 +4,9 @@ namespace WebApps.Tests
 {
     public sealed class BloodBankServer : WebAppServer
     {
-        // Beside the seeded A+ acceptor and donor: members that an A+ member must not be offered.
+        // Beside the seeded A+ acceptor and donor: members that an A+ member must not be offered, and an O- donor that an A+ acceptor must be.
         public BloodBankServer() : base("BloodBank", "blood.sql",
-            "INSERT INTO Donor (Name, Password, Phone, BloodGrp, Status, Availability) VALUES ('Bilal', 'x', '1', 'B+', 'Approved', 'Yes'), ('Kamran', 'x', '2', 'A+', 'Pending', 'Yes');\n" +
+            "INSERT INTO Donor (Name, Password, Phone, BloodGrp, Status, Availability) VALUES ('Bilal', 'x', '1', 'B+', 'Approved', 'Yes'), ('Kamran', 'x', '2', 'A+', 'Pending', 'Yes'), ('Omar', 'x', '4', 'O-', 'Approved', 'Yes');\n" +
             "INSERT INTO Acceptor (Name, Password, Phone, BloodGrp, Status) VALUES ('Rabia', 'x', '3', 'B+', 'Approved');\n") { }
     }
 
@@ -31,6 +31,7 @@ namespace WebApps.Tests
             Assert.Contains("<td>donor</td><td>A+</td>", donors);
             Assert.DoesNotContain("Bilal", donors);
             Assert.DoesNotContain("Kamran", donors);
+            Assert.Contains("<td>Omar</td><td>O-</td>", donors);
             Assert.Equal("/Acceptor/UpdationSuccessful", acceptor.Post("Acceptor/UpdateInfo", "phone", "0333-7654321", "pass", "acceptor"));
             Assert.Contains("0333-7654321", acceptor.Get("Acceptor/DisplayAcceptor"));
             Assert.Equal("/Acceptor/PasswordUpdationSuccessful", acceptor.Post("Acceptor/ConfirmPassword", "newpass", "s3cret"));

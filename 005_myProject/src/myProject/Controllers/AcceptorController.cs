@@ -20,6 +20,10 @@ namespace MyProject.Controllers
         }
         public ActionResult ViewDon()
         {
+            if (Session["userId"] == null)
+            {
+                return RedirectToAction("Index", "Home");
+            }
             int id = (int)Session["userId"];
             Acceptor acceptor = new Models.Acceptor();
             acceptor = db.Acceptors.Find(id);
@@ -45,56 +49,56 @@ namespace MyProject.Controllers
                         {
                             if (res .Equals("O+"))
                             {
-                                if(li.BloodGrp.Equals(res))
+                                if(li.BloodGrp.Equals(res) || li.BloodGrp.Equals("O-"))
                                 {
                                     list.Add(li);
                                 }      
                             }
                             else if (res .Equals("O-"))
                             {
-                                if (li.BloodGrp.Equals("O-") || li.BloodGrp.Equals("O+") || li.BloodGrp.Equals("A+") || li.BloodGrp.Equals("A-") || li.BloodGrp.Equals("B+") || li.BloodGrp.Equals("B-") || li.BloodGrp.Equals("AB+") || li.BloodGrp.Equals("AB-"))
+                                if (li.BloodGrp.Equals("O-"))
                                 {
                                     list.Add(li);
                                 }
                              }
                             else if (res .Equals("A+"))
                             {
-                                if (li.BloodGrp.Equals("A+") || li.BloodGrp.Equals("AB+"))
+                                if (li.BloodGrp.Equals("A+") || li.BloodGrp.Equals("A-") || li.BloodGrp.Equals("O+") || li.BloodGrp.Equals("O-"))
                                 {
                                     list.Add(li);
                                 }
                             }
                             else if (res .Equals("A-"))
                             {
-                                if (li.BloodGrp.Equals("A-") || li.BloodGrp.Equals("A+") || li.BloodGrp.Equals("AB+") || li.BloodGrp.Equals("AB-"))
+                                if (li.BloodGrp.Equals("A-") || li.BloodGrp.Equals("O-"))
                                 {
                                     list.Add(li);
                                 }
                             }
                             else if (res .Equals("B+"))
                             {
-                                if (li.BloodGrp.Equals("B+") || li.BloodGrp.Equals("AB+"))
+                                if (li.BloodGrp.Equals("B+") || li.BloodGrp.Equals("B-") || li.BloodGrp.Equals("O+") || li.BloodGrp.Equals("O-"))
                                 {
                                     list.Add(li);
                                 }
                             }
                             else if (res .Equals("B-"))
                             {
-                                if (li.BloodGrp.Equals("B-") || li.BloodGrp.Equals("B+") || li.BloodGrp.Equals("AB+") || li.BloodGrp.Equals("AB-"))
+                                if (li.BloodGrp.Equals("B-") || li.BloodGrp.Equals("O-"))
                                 {
                                     list.Add(li);
                                 }
                             }
                             else if (res .Equals("AB+"))
                             {
-                                if (li.BloodGrp.Equals("AB+"))
+                                if (li.BloodGrp.Equals("O-") || li.BloodGrp.Equals("O+") || li.BloodGrp.Equals("A+") || li.BloodGrp.Equals("A-") || li.BloodGrp.Equals("B+") || li.BloodGrp.Equals("B-") || li.BloodGrp.Equals("AB+") || li.BloodGrp.Equals("AB-"))
                                 {
                                     list.Add(li);
                                 }
                             }
                             else if (res .Equals("AB-"))
                             {
-                                if (li.BloodGrp.Equals("B-") || li.BloodGrp.Equals("A-") || li.BloodGrp.Equals("AB-"))
+                                if (li.BloodGrp.Equals("B-") || li.BloodGrp.Equals("A-") || li.BloodGrp.Equals("AB-") || li.BloodGrp.Equals("O-"))
                                 {
                                     list.Add(li);
                                 }
@@ -112,6 +116,10 @@ namespace MyProject.Controllers
             int id = (int)Session["userId"];
             Acceptor acceptor = new Models.Acceptor();
             acceptor = db.Acceptors.Find(id);
+            if (acceptor == null)
+            {
+                return HttpNotFound();
+            }
             ViewBag.blood = acceptor.BloodGrp;
             var res = db.Donors.ToList();
             return View(res);
