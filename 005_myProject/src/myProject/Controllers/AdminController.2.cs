@@ -107,6 +107,9 @@ namespace MYproject.Controllers
             ViewBag.rooms = new SelectList(rooms);
         }
 
+        [Authorize(Roles = "admin")]
+        [ValidateAntiForgeryToken]
+        [HttpPost]
         public string delLecture()
         {
             string id = Request["Id"];
@@ -346,6 +349,9 @@ namespace MYproject.Controllers
             return Json(listObj, JsonRequestBehavior.AllowGet);
         }
 
+        [Authorize(Roles = "admin")]
+        [ValidateAntiForgeryToken]
+        [HttpPost]
         public string UpdateLecture()
         {
             string id = Request["Id"];
@@ -375,7 +381,7 @@ namespace MYproject.Controllers
                     lec.RoomNo = Request["RoomNo"];
                     lec.Teacher = Request["Teacher"];
                     lec.Course = Request["Subject"];
-                    lec.Date = Request["SelectedDate"];
+                    lec.Date = string.IsNullOrEmpty(Request["SelectedDate"]) ? "a" : Request["SelectedDate"];
 
                     db.SaveChanges();
 
