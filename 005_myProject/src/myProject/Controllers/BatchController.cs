@@ -36,6 +36,7 @@ namespace MYproject.Controllers
         /// none, falls through to false.
         /// </summary>
         [Authorize(Roles = "admin")]
+        [HttpPost]
         public JsonResult addAllBatch(Batch batch)
         {
             string id = Request["oper"];
