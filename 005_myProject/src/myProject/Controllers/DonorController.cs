@@ -21,6 +21,10 @@ namespace MyProject.Controllers
         {
             int userId;
 
+            if (Session["userId"] == null)
+            {
+                return RedirectToAction("Index", "Home");
+            }
             userId = (int)Session["userId"];
             Donor donor = new Donor();
             donor = db.Donors.Find(userId);
@@ -41,7 +45,7 @@ namespace MyProject.Controllers
                     {
                         if (blood.Equals("O+"))
                         {
-                            if (acept.BloodGrp.Equals(blood))
+                            if (acept.BloodGrp.Equals("O+") || acept.BloodGrp.Equals("A+") || acept.BloodGrp.Equals("B+") || acept.BloodGrp.Equals("AB+"))
                             {
                                 list.Add(acept);
                             }
@@ -90,7 +94,7 @@ namespace MyProject.Controllers
                         }
                         else if (blood.Equals("AB-"))
                         {
-                            if (acept.BloodGrp.Equals("B-") || acept.BloodGrp.Equals("A-") || acept.BloodGrp.Equals("AB-"))
+                            if (acept.BloodGrp.Equals("AB+") || acept.BloodGrp.Equals("AB-"))
                             {
                                 list.Add(acept);
                             }
@@ -110,6 +114,10 @@ namespace MyProject.Controllers
             userId = (int)Session["userId"];
             Donor donor = new Donor();
             donor = db.Donors.Find(userId);
+            if (donor == null)
+            {
+                return HttpNotFound();
+            }
             ViewBag.blood = donor.BloodGrp;
 
             var list1 = db.Acceptors.ToList();
