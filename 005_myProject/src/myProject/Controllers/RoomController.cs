@@ -26,6 +26,7 @@ namespace MYproject.Controllers
         /// Driven by the "oper" form field: add, del or edit, otherwise false with no change.
         /// </summary>
         [Authorize(Roles = "admin")]
+        [HttpPost]
         public JsonResult addAllRoom(Room room)
         {
 
