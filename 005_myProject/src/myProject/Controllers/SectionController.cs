@@ -27,6 +27,7 @@ namespace MYproject.Controllers
         /// save nothing.
         /// </summary>
         [Authorize(Roles = "admin")]
+        [HttpPost]
         public JsonResult addAllSect(Section section)
         {
 
