@@ -27,6 +27,7 @@ namespace MYproject.Controllers
         /// Reads the "oper" form field to choose add, del or edit; other values return false.
         /// </summary>
         [Authorize(Roles = "admin")]
+        [HttpPost]
         public JsonResult addAllShft(Shift shift)
         {
 
