@@ -25,7 +25,7 @@ namespace WebApps.Tests
         public void SignUp_UserSignsUpAndLogsIn()
         {
             var user = server.Visit();
-            Assert.Equal("/SignUp/SignUP", user.Post("SignUp/SaveSignUp", "UserName", "", "Passward", ""));
+            Assert.Contains("Some Field is Empty", user.Post("SignUp/SaveSignUp", "UserName", "", "Passward", ""));
             Assert.Equal("/Home/Login", user.Post("SignUp/SaveSignUp", "UserName", "Imran", "Passward", "pw1"));
             Assert.Contains("Wrong user name or password", user.Post("Home/Login", "userName", "Imran", "passward", "pw2"));
             Assert.Equal("/", user.Post("Home/Login", "userName", "Imran", "passward", "pw1"));

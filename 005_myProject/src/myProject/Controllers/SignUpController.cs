@@ -28,7 +28,7 @@ namespace MyProject.Controllers
             return RedirectToAction("Login", "Home");
             }
             ModelState.AddModelError("Field", "Some Field is Empty");
-            return RedirectToAction("SignUP","SignUp");
+            return View("SignUp", user);
         }
 
     }
