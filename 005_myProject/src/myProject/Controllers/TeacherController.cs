@@ -28,6 +28,7 @@ namespace MYproject.Controllers
         /// unchanged.
         /// </summary>
         [Authorize(Roles = "admin")]
+        [HttpPost]
         public JsonResult addAll(Teacher teacher)
         {
 
