@@ -105,10 +105,10 @@ namespace MyProject
                                         UpdateToolStripMenuItem(menuItem, resourceManager, itemKey);
                                     }
                                 }
-                                else if (itemsList is IList<string> textList)
+                                else if (item is string)
                                 {
                                     // 对于字符串列表（如ComboBox）
-                                    textList[i] = itemText;
+                                    itemsList[i] = itemText;
                                 }
                             }
                         }
