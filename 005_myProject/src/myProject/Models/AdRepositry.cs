@@ -35,6 +35,7 @@ namespace MyProject.Models
         {
             Database1Entities2 databaseEntity = new Database1Entities2();
             var getAd = from x in databaseEntity.Ads
+                        orderby x.Id
                         select x.Id;
             int id = 0;
             foreach (int x in getAd)
