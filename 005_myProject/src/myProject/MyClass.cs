@@ -44,7 +44,7 @@ namespace DataClass
             getcon();
             SqlCommand SQLcom = My_con.CreateCommand();
             SQLcom.CommandText = SQLstr;
-            SqlDataReader Dread = SQLcom.ExecuteReader();
+            SqlDataReader Dread = SQLcom.ExecuteReader(CommandBehavior.CloseConnection);
             return Dread;
 
         }
