@@ -213,8 +213,8 @@ namespace MyProject
                 {
                     try
                     {
-                        // 处理特殊字符
-                        string safeText = System.Security.SecurityElement.Escape(item.text);
+                        // 特殊字符由写入器转义
+                        string safeText = item.text;
                         writer.AddResource(item.controlPath, safeText);
                         Console.WriteLine($"添加资源: {item.controlPath} = {safeText}");
                     }
