@@ -91,11 +91,16 @@ namespace MyProject
                 {
                     int duration = 0;
                     decimal progress = 0;
+                    decimal plainProgress = 0;
                     foreach (Task task in _tasks)
                     {
                         duration += task.Duration;
                         progress += (task.Progress / 100m) * task.Duration;
+                        plainProgress += task.Progress;
                     }
+                    // With no total duration to weight by, subtasks count equally.
+                    if (duration == 0)
+                        return System.Convert.ToInt32(plainProgress / _tasks.Count);
                     // Each subtask's progress is weighted by its duration. For example, 50% over 2
                     // days plus 100% over 2 days gives (1 + 2) / 4 = 75%.
                     return System.Convert.ToInt32((progress / (decimal)duration) * 100m);
