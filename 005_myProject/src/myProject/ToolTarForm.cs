@@ -89,6 +89,10 @@ namespace MyProject
             {
                 control = MyProjectPublicVar.txt;
             }
+            if (control == null)
+            {
+                return;
+            }
             // Only the family comes from the combo. Size and style are copied from the control's
             // current font.
             Font font = new Font(cbFamily.Text.Trim(), control.Font.SizeInPoints, control.Font.Style);
@@ -117,6 +121,10 @@ namespace MyProject
             {
                 control = MyProjectPublicVar.txt;
             }
+            if (control == null)
+            {
+                return;
+            }
             // The size list includes "10.5", so the point size is parsed as a float rather than an
             // int.
             Font font = new Font(control.Font.FontFamily, float.Parse(cbSize.Text.Trim()), control.Font.Style);
@@ -138,6 +146,10 @@ namespace MyProject
             if (MyProjectPublicVar.txt != null)
             {
                 control = MyProjectPublicVar.txt;
+            }
+            if (control == null)
+            {
+                return;
             }
             // XOR flips just the Bold bit of the control's current style, so Bold|Italic becomes
             // Italic and Italic becomes Bold|Italic. The button's Checked state is not consulted.
@@ -162,6 +174,10 @@ namespace MyProject
             {
                 control = MyProjectPublicVar.txt;
             }
+            if (control == null)
+            {
+                return;
+            }
             Font font = new Font(control.Font.FontFamily, control.Font.SizeInPoints, control.Font.Style ^ System.Drawing.FontStyle.Italic);
             SetIniData(font);
         }
@@ -182,6 +198,10 @@ namespace MyProject
             if (MyProjectPublicVar.txt != null)
             {
                 control = MyProjectPublicVar.txt;
+            }
+            if (control == null)
+            {
+                return;
             }
             Font font = new Font(control.Font.FontFamily, control.Font.SizeInPoints, control.Font.Style ^ FontStyle.Underline);
             SetIniData(font);
@@ -467,15 +487,13 @@ namespace MyProject
                     MyProjectPublicVar.control.BackColor = color.Color;
                     ColorConverter cc = new ColorConverter();
                     Class_Function.WriteIni(MyProjectPublicVar.strbiaoshi, "背景颜色", cc.ConvertToInvariantString(color.Color));
+                    DataClass.DealdbImg.SetNullImage(MyProjectPublicVar.control, MyProjectPublicVar.id_backimg, "系统设置", false);
                 }
                 catch (Exception ex)
                 {
                     throw ex;
                 }
             }
-
-           // This runs after the dialog whether it was confirmed or cancelled.
-           DataClass.DealdbImg.SetNullImage(MyProjectPublicVar.control, MyProjectPublicVar.id_backimg, "系统设置", false);
         }
         #endregion
 
