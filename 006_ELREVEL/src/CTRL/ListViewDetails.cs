@@ -33,6 +33,7 @@ namespace ELREVEL.CTRL
             this.FullRowSelect = true;
             this.GridLines = true;
             colomnNum = 0;
+            this.MouseDown += DoubleBufferListView_MouseDown;
         }
 
         /************************
