@@ -38,9 +38,9 @@ namespace ELREVEL.CTRL
         {
             List<string> slist = ss.newListFromW(st,-1);
             _borderWidth = md.atoi(slist[0]);
-            // Opacity is not clamped here the way the Opacity setter clamps it, but Color.FromArgb
+            // Opacity is clamped here the way the Opacity setter clamps it, since Color.FromArgb
             // in OnPaint needs 0-255.
-            _opacity = md.atoi(slist[1]) ;  //透明度
+            _opacity = Math.Max(0, Math.Min(255, md.atoi(slist[1]))) ;  //透明度
             _borderColor = md.GetColorFromRGBString (slist[2]);
             // Border style always resets to Solid, since the settings string has no field for it.
             _borderStyle = DashStyle.Solid;
@@ -125,7 +125,7 @@ namespace ELREVEL.CTRL
             List<string> slist = ss.newListFromW(settings,-1);
 
             _borderWidth = md.atoi(slist[0]);
-            _opacity = md.atoi(slist[1]);  //透明度
+            _opacity = Math.Max(0, Math.Min(255, md.atoi(slist[1])));  //透明度
             _borderColor = md.GetColorFromRGBString(slist[2]);
             _borderStyle = DashStyle.Solid;
             _fontName = slist[3];
@@ -168,7 +168,7 @@ namespace ELREVEL.CTRL
                 p.DashStyle = _borderStyle;
                 // The -1 keeps the right and bottom edges inside the client area, because
                 // DrawRectangle covers width+1 pixels.
-                e.Graphics.DrawRectangle(p, e.ClipRectangle.Left, e.ClipRectangle.Top,
+                e.Graphics.DrawRectangle(p, 0, 0,
                     this.Width - 1, this.Height - 1);
                 p.Dispose();
             }
