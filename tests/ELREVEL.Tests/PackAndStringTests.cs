@@ -49,9 +49,10 @@ namespace ELREVEL.Tests
 
             r.del(1);
             string copy = temp("pack-copy.wdb");
-            File.Delete(copy);
+            File.Copy(pack, copy, true);
             r.saveNewFile(copy);
             Assert.Equal(new List<string> { "judge.png", "tail" }, new WDBPLUS(copy).getAllContentsString());
+            Assert.True(new FileInfo(copy).Length < new FileInfo(pack).Length);
         }
 
         [Fact]

@@ -62,7 +62,7 @@ namespace ELREVEL.DATABASE {
         public void writeWdb2Disk(string path) {
             if (db.Count % 2 != 0) return;
             if (db.Count == 0) return;
-            using (FileStream fw = new FileStream(path, FileMode.OpenOrCreate, FileAccess.Write)) {
+            using (FileStream fw = new FileStream(path, FileMode.Create, FileAccess.Write)) {
                 for (int i = 0; i < db.Count; i++) {
                     if (db[i] == "str") {
                         string sout = db[i + 1];
@@ -104,7 +104,7 @@ namespace ELREVEL.DATABASE {
                 newStringFileName = prefix + newStringFileName;
             }
             using (FileStream fr = new FileStream(dbPath, FileMode.Open, FileAccess.Read))
-            using (FileStream fw = new FileStream(newStringFileName, FileMode.OpenOrCreate, FileAccess.Write)) {
+            using (FileStream fw = new FileStream(newStringFileName, FileMode.Create, FileAccess.Write)) {
                 // The name record is at index and its data record at index + 1.
                 string posLen = catalogPosLen[index + 1];
                 fwrite(fw, fr, posLen);
@@ -307,7 +307,7 @@ namespace ELREVEL.DATABASE {
             ArrayDel=" "+ArrayDel+" ";
             int cataLen = catalogType.Count;
             using (FileStream fr = new FileStream(dbPath, FileMode.Open, FileAccess.Read))
-            using (FileStream fw = new FileStream(nwf, FileMode.OpenOrCreate, FileAccess.Write)) {
+            using (FileStream fw = new FileStream(nwf, FileMode.Create, FileAccess.Write)) {
                 for (int i = 0; i < cataLen; i++) {
                     int index = catalogIndex[i];
                     // The list is padded with spaces at both ends so that " 1 " cannot match
@@ -402,7 +402,7 @@ namespace ELREVEL.DATABASE {
             if (ArrayDel.Trim() == "") return;
             int cataLen = catalogType.Count;
             using (FileStream fr = new FileStream(dbPath, FileMode.Open, FileAccess.Read))
-            using (FileStream fw = new FileStream(nwf, FileMode.OpenOrCreate, FileAccess.Write)) {
+            using (FileStream fw = new FileStream(nwf, FileMode.Create, FileAccess.Write)) {
                 for (int i = 0; i < cataLen; i++) {
                     int index = catalogIndex[i];
                     if (ss.findWE(ArrayDel, index.ToString()) < 0) continue;
@@ -536,7 +536,10 @@ namespace ELREVEL.DATABASE {
                 if (sum_read_bytes > 0) {
                     MemoryStream m = new MemoryStream();
                     m.Write(wb2, 0, wb2.Length);
-                    Bitmap img = (Bitmap)Bitmap.FromStream(m);
+                    m.Position = 0;
+                    Bitmap img;
+                    using (Image src = Bitmap.FromStream(m))
+                        img = new Bitmap(src);
                     m.Dispose();
                     return img;
                 }
