@@ -61,6 +61,8 @@ namespace ELREVEL.DATABASE                     // version 170523_v2
             listLen.Clear();
             indexMax = 0;
             index = 0;
+            db = new byte[buff.Length];
+            buff.CopyTo(db, 0);
             if (buff.Length < 5)
             {
                 return;
@@ -145,6 +147,7 @@ namespace ELREVEL.DATABASE                     // version 170523_v2
                 filelen = (int)fs.Length;
                 byte[] data = new byte[filelen];
                 fs.Read(data, 0, filelen);
+                fs.Close();
                 byte bt = 2;
                 int len = data.Length;
                 byte[] l = intTobyte4(len);
