@@ -711,6 +711,7 @@ namespace ELREVEL
             // at each end.
             ss myss = new ss(line);
             string line2 = myss.ToString();
+            if (line2.Length == 0) return newListFromW(null, forceToNumber < 0 ? -1 : forceToNumber);
             if (line2.Substring(0, 1) == "|")
                 line2 = line2.Substring(1, line2.Length - 1);
             if (line2.Substring(line2.Length - 1, 1) == "|")
