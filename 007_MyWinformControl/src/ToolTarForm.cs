@@ -380,9 +380,9 @@ namespace MyWinformControl
                 {
                     throw ee;
                 }
+                //将图片设为空进ini文件里面
+                DealdbImg.SetNullImage(MyControlPublicVar.control, MyControlPublicVar.id_backimg, "背景图片", false);
             }
-            //将图片设为空进ini文件里面
-            DealdbImg.SetNullImage(MyControlPublicVar.control, MyControlPublicVar.id_backimg, "背景图片", false);
         }
 
 
@@ -520,8 +520,9 @@ namespace MyWinformControl
 
         private void ToolTarForm_FormClosing(object sender, FormClosingEventArgs e)
         {
-            // Closing is always cancelled, so the close button never closes this form.
-            e.Cancel = true;//取消关闭界面
+            // Closing by the user is cancelled, so the close button never closes this form.
+            if (e.CloseReason == CloseReason.UserClosing)
+                e.Cancel = true;//取消关闭界面
         }
 
         private void ToolTarForm_Activated(object sender, EventArgs e)
