@@ -298,6 +298,10 @@ namespace WpfFeelSystem.Controls
 
         private void btn_next_Click(object sender, RoutedEventArgs e)
         {
+            if (timer2.IsEnabled)
+            {
+                return;
+            }
             // The check boxes are locked so the choice cannot change after submitting. Every child
             // of panel_duoxuan must be a CheckBox, or the cast throws.
             foreach (var ctr in (control_exam.panel_duoxuan.Children))
