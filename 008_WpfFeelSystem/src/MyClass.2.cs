@@ -61,7 +61,7 @@ namespace WpfFeelSystem
             getcon();
             SqlCommand MY_CMD = My_con.CreateCommand();
             MY_CMD.CommandText = SQLstr;
-            SqlDataReader MY_reader = MY_CMD.ExecuteReader();
+            SqlDataReader MY_reader = MY_CMD.ExecuteReader(CommandBehavior.CloseConnection);
 
             return MY_reader;
 
