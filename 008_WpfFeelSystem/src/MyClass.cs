@@ -51,7 +51,7 @@ namespace WpfFeelSystem
             getcon();
             SqlCommand com = My_con.CreateCommand();//执行
             com.CommandText = SQLstr;//""填写SQL语句""
-            return com.ExecuteReader();
+            return com.ExecuteReader(CommandBehavior.CloseConnection);
 
         }
 
