@@ -290,6 +290,10 @@ namespace WpfFeelSystem
 
         private void btn_next_Click(object sender, RoutedEventArgs e)
         {
+            if (timer2.IsEnabled)
+            {
+                return;
+            }
             if (control_duoxuan.所选答案 == control_duoxuan.答案)
             {
                 control_duoxuan.lab_tip.Content = "恭喜您答对了!";
