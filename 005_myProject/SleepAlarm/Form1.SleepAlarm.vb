@@ -2,7 +2,7 @@ Imports System.Threading
 
 Namespace MyProject
 ''' <summary>
-''' The rest of the camera sleep alarm's Form1 (../src/myProject/Form1.2.vb and Form1.2.Designer.vb):
+''' The rest of the camera sleep alarm's Form1 (Form1.vb and Form1.Designer.vb):
 ''' the fields its designer code uses but does not declare, the serial port's send and read, and the
 ''' Connect button.
 ''' </summary>

@@ -4,7 +4,7 @@ Option Explicit On
 Namespace My.Resources
 
     ''' <summary>
-    ''' The images that Form1.2.Designer.vb shows on its buttons and status strip (blank placeholders,
+    ''' The images that Form1.Designer.vb shows on its buttons and status strip (blank placeholders,
     ''' from Resources.resx).
     ''' </summary>
     <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(), _
