@@ -25,8 +25,7 @@ namespace MyProject.Controllers
                 return RedirectToAction("Index", "Home");
             }
             int id = (int)Session["userId"];
-            Acceptor acceptor = new Models.Acceptor();
-            acceptor = db.Acceptors.Find(id);
+            Acceptor acceptor = db.Acceptors.Find(id);
             string res = "";
             List<MyProject.Models.Donor> list2 = new List<MyProject.Models.Donor>();
             if (acceptor == null)
@@ -114,8 +113,7 @@ namespace MyProject.Controllers
         public ActionResult ViewDonors()
         {
             int id = (int)Session["userId"];
-            Acceptor acceptor = new Models.Acceptor();
-            acceptor = db.Acceptors.Find(id);
+            Acceptor acceptor = db.Acceptors.Find(id);
             if (acceptor == null)
             {
                 return HttpNotFound();
@@ -133,8 +131,7 @@ namespace MyProject.Controllers
         public ActionResult ChangePassword()
         {
             int id = (int)Session["userId"];
-            Acceptor acceptor = new Models.Acceptor();
-            acceptor = db.Acceptors.Find(id);
+            Acceptor acceptor = db.Acceptors.Find(id);
             if (acceptor == null)
             {
                 return HttpNotFound();
@@ -206,8 +203,7 @@ namespace MyProject.Controllers
            public ActionResult ViewRecord()
            {
                int id = (int)Session["userId"];
-               Acceptor acceptor = new Models.Acceptor();
-               acceptor = db.Acceptors.Find(id);
+               Acceptor acceptor = db.Acceptors.Find(id);
                if (acceptor == null)
                {
                    return HttpNotFound();
@@ -223,8 +219,7 @@ namespace MyProject.Controllers
            public ActionResult DisplayAcceptor()
            {
                int id = (int)Session["userId"];
-               Acceptor acceptor = new Models.Acceptor();
-               acceptor = db.Acceptors.Find(id);
+               Acceptor acceptor = db.Acceptors.Find(id);
                if (acceptor != null)
                {
                    ViewBag.acceptor = acceptor;
@@ -243,8 +238,7 @@ namespace MyProject.Controllers
            public ActionResult EditDetails()
            {
                int id = (int)Session["userId"];
-               Acceptor acceptor = new Models.Acceptor();
-               acceptor = db.Acceptors.Find(id);
+               Acceptor acceptor = db.Acceptors.Find(id);
                if (acceptor != null)
                {
                    ViewBag.edit = acceptor;
@@ -262,8 +256,7 @@ namespace MyProject.Controllers
                string password = Request["pass"];
                string phone = Request["phone"];
                int id = (int)Session["userId"];
-               Acceptor acc1 = new Models.Acceptor();
-               acc1 = db.Acceptors.Find(id);
+               Acceptor acc1 = db.Acceptors.Find(id);
                userss usr1 = new userss();
                if (acc1 != null)
                {
@@ -296,8 +289,7 @@ namespace MyProject.Controllers
            public ActionResult UpdationSuccessful()
            {
                int id = (int)Session["userId"];
-               Acceptor acc1 = new Models.Acceptor();
-               acc1 = db.Acceptors.Find(id);
+               Acceptor acc1 = db.Acceptors.Find(id);
                if (acc1!= null)
                {
                    ViewBag.ob = acc1;

@@ -26,8 +26,7 @@ namespace MyProject.Controllers
                 return RedirectToAction("Index", "Home");
             }
             userId = (int)Session["userId"];
-            Donor donor = new Donor();
-            donor = db.Donors.Find(userId);
+            Donor donor = db.Donors.Find(userId);
             if (donor == null)
             {
                 return HttpNotFound();
@@ -112,8 +111,7 @@ namespace MyProject.Controllers
             int userId;
 
             userId = (int)Session["userId"];
-            Donor donor = new Donor();
-            donor = db.Donors.Find(userId);
+            Donor donor = db.Donors.Find(userId);
             if (donor == null)
             {
                 return HttpNotFound();
@@ -134,8 +132,7 @@ namespace MyProject.Controllers
             int userId;
 
             userId = (int)Session["userId"];
-            Donor donor = new Donor();
-            donor = db.Donors.Find(userId);
+            Donor donor = db.Donors.Find(userId);
 
             return View(donor);
         }
@@ -149,8 +146,7 @@ namespace MyProject.Controllers
             int userId;
 
             userId = (int)Session["userId"];
-            Donor donor = new Donor();
-            donor = db.Donors.Find(userId);
+            Donor donor = db.Donors.Find(userId);
             if (donor != null)
             {
                 var users123 = db.usersses.ToList();
@@ -206,8 +202,7 @@ namespace MyProject.Controllers
             int userId;
 
             userId = (int)Session["userId"];
-            Donor donor = new Donor();
-            donor = db.Donors.Find(userId);
+            Donor donor = db.Donors.Find(userId);
             if (donor == null)
             {
                 return HttpNotFound();
@@ -224,8 +219,7 @@ namespace MyProject.Controllers
             int userId;
 
             userId = (int)Session["userId"];
-            Donor donor = new Donor();
-            donor = db.Donors.Find(userId);
+            Donor donor = db.Donors.Find(userId);
             if (donor != null)
             {
                 ViewBag.donor = donor;
