@@ -33,7 +33,7 @@ namespace ELREVEL.CTRL
             this.FullRowSelect = true;
             this.GridLines = true;
             colomnNum = 0;
-            this.MouseDown += DoubleBufferListView_MouseDown;
+            this.MouseDown += ListViewDetails_MouseDown;
         }
 
         /************************
@@ -106,7 +106,7 @@ namespace ELREVEL.CTRL
             Items.Clear();
         }
         /* 自定义Click响应Event */
-        private void DoubleBufferListView_MouseDown(object sender, MouseEventArgs e)
+        private void ListViewDetails_MouseDown(object sender, MouseEventArgs e)
         {
             System.Drawing.Point mousePoint = this.PointToClient(Cursor.Position);  //获得相对于ListView的坐标
             // Uses the current cursor position, not the event location. OnCellClick fires only

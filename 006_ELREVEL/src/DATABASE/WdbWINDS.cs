@@ -30,11 +30,7 @@ namespace ELREVEL.DATABASE                     // version 170523_v2
             indexMax = 0;
             index = 0;
             listType = new List<byte>();
-            listType.Add(1);
-            listType.Clear();
             listLen = new List<int>();
-            listLen.Add(1);
-            listLen.Clear();
         }
         // 有参数构造函数
         public WdbWINDS(byte[] buff)
@@ -46,11 +42,7 @@ namespace ELREVEL.DATABASE                     // version 170523_v2
             indexMax = 0;
             index = 0;
             listType = new List<byte>();
-            listType.Add(1);
-            listType.Clear();
             listLen = new List<int>();
-            listLen.Add(1);
-            listLen.Clear();
             reBuildWdb(db);
         }
         
@@ -70,9 +62,8 @@ namespace ELREVEL.DATABASE                     // version 170523_v2
             int dbi = 0;
             while (true)
             {
-                // The type byte is read from buff but the length from db, so both bounds are
-                // checked; parsing stops at the first truncated or negative-length record, and
-                // trailing bytes are not indexed.
+                // Parsing stops at the first truncated or negative-length record, and trailing
+                // bytes are not indexed.
                 if (dbi + 5 > buff.Length || dbi + 5 > db.Length)
                 {
                     break;
