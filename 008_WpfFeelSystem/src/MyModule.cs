@@ -762,13 +762,13 @@ namespace WpfFeelSystem
         /// <returns></returns>
         public OleDbDataReader getcom(string SQLstr)
         {
-            // The caller owns the returned reader; its connection is left open for it.
+            // The caller owns the returned reader; closing it closes its connection.
             try
             {
                 getcon();
                 OleDbCommand command = My_con.CreateCommand();
                 command.CommandText = SQLstr;
-                OleDbDataReader reader = command.ExecuteReader();
+                OleDbDataReader reader = command.ExecuteReader(CommandBehavior.CloseConnection);
                 return reader;
             }
             catch (Exception exception)

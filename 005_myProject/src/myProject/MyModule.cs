@@ -317,7 +317,7 @@ namespace DataClass
                 getcon();
                 OleDbCommand My_com = My_con.CreateCommand();
                 My_com.CommandText = SQLstr;
-                OleDbDataReader My_dr = My_com.ExecuteReader();
+                OleDbDataReader My_dr = My_com.ExecuteReader(CommandBehavior.CloseConnection);
                 return My_dr;
             }
             catch (Exception e)
