@@ -35,15 +35,12 @@ namespace ELREVEL.DATABASE                     // version 170523_v2
         // 有参数构造函数
         public WdbWINDS(byte[] buff)
         {
-            // Copied so that later changes to the caller's array do not affect this reader.
-            db = new byte[buff.Length];
-            buff.CopyTo(db, 0);
             recordBuff = new byte[0];
             indexMax = 0;
             index = 0;
             listType = new List<byte>();
             listLen = new List<int>();
-            reBuildWdb(db);
+            reBuildWdb(buff);
         }
         
         // 重建读取器
@@ -53,6 +50,7 @@ namespace ELREVEL.DATABASE                     // version 170523_v2
             listLen.Clear();
             indexMax = 0;
             index = 0;
+            // Copied so that later changes to the caller's array do not affect this reader.
             db = new byte[buff.Length];
             buff.CopyTo(db, 0);
             if (buff.Length < 5)
