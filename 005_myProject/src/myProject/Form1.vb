@@ -654,6 +654,9 @@ Public Class Form1
                 result = MessageBox.Show("同じ名前のファイルがあります。上書きしますか?", "ファイルの新規作成", _
                     MessageBoxButtons.YesNo)
                 If result <> DialogResult.Yes Then
+                    If untitledFlag Then
+                        currentFileName = newFileName
+                    End If
                     Exit Sub
                 End If
             End If
@@ -1484,7 +1487,7 @@ Public Class Form1
                 ' With no picture, the three empty fields keep the note in the fourth position.
                 valueString = ",,,"                      'グラフィックパス、幅、高さ
             End If
-            valueString = valueString + TextBox2.Text.Replace(vbCrLf, vbTab).Replace(vbLf, vbTab)
+            valueString = valueString + TextBox2.Text.Replace(vbCrLf, vbTab).Replace(vbCr, vbTab).Replace(vbLf, vbTab)
             hashTable(keyString) = valueString
         End If
 
@@ -1750,7 +1753,9 @@ Public Class Form1
         Dim success As Boolean = True
         Try
             ' Image.FromFile keeps the file open until the image is disposed.
+            Dim oldImage As Image = PictureBox1.Image
             PictureBox1.Image = Image.FromFile(path)
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             success = False
