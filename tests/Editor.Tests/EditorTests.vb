@@ -100,6 +100,23 @@ Public Class EditorTests
     End Sub
 
     <Fact>
+    Public Sub UntitledSaveAsNotOverwritingAsksForANameAgainOnTheNextSave()
+        OpenForm()
+        ShowEditor()
+        Item("TextBox1").Text = "memo"
+        ' The dialog proposes a name made from the clock, so each name of the next seconds exists.
+        Dim existing = Enumerable.Range(0, 10).Select(Function(s) Path.Combine(dir, Date.Now.AddSeconds(s).ToString("\m" & "yyMMdd-HHmmss") + ".txt")).ToList()
+        existing.ForEach(Sub(f) File.WriteAllText(f, "old"))
+        Item("SaveFileDialog1").InitialDirectory = dir
+        Answer("Save", "No")
+        Item("mnuFileSave").PerformClick()
+        Answer("Cancel")
+        Item("mnuFileSave").PerformClick()
+        Assert.EndsWith("*", form.Text)
+        Assert.All(existing, Sub(f) Assert.Equal("old", File.ReadAllText(f)))
+    End Sub
+
+    <Fact>
     Public Sub CutAndPasteGoThroughTheClipboardAndAnEmptyOneIsIgnored()
         OpenForm()
         ShowEditor()
@@ -153,14 +170,14 @@ Public Class EditorTests
         OpenForm()
         Item("btnDiary").PerformClick()
         ' Mono's TextBox gives a typed line break as vbLf.
-        Item("TextBox2").Text = "first" & vbLf & "second, with a comma"
+        Item("TextBox2").Text = "first" & vbLf & "second, with a comma" & vbCr & "pasted"
         Item("btnDiary").PerformClick()
         CloseForm()
 
         Dim lines() As String = File.ReadAllLines(Path.Combine(dir, "diary.txt"), sjis)
-        Assert.Equal(Date.Today.ToString("yyyyMMdd") & ",,,,first" & vbTab & "second, with a comma", lines.Single())
+        Assert.Equal(Date.Today.ToString("yyyyMMdd") & ",,,,first" & vbTab & "second, with a comma" & vbTab & "pasted", lines.Single())
         OpenForm()
-        Assert.Equal({"first", "second, with a comma"}, Item("TextBox2").Lines)
+        Assert.Equal({"first", "second, with a comma", "pasted"}, Item("TextBox2").Lines)
     End Sub
 
     <Fact>
