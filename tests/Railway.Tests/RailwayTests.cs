@@ -39,7 +39,7 @@ namespace Railway.Tests
             customer.Post("Home/saveregister", "Name", "Sara_Ali", "email", "sara@example.com", "Password", "pw12", "rePassword", "pw12", "Phone", "0300123", "selector", "Female");
             Assert.Contains("Account Created", customer.Get("Home/Register"));
             Assert.EndsWith("/", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "pw12"));
-            customer.Post("Home/upuser", "Username", "Sara_Ali", "Password", "newpw", "rPassword", "newpw");
+            customer.Post("Home/upuser", "__RequestVerificationToken", customer.Token("Home/Pass"), "Username", "Sara_Ali", "Password", "newpw", "rPassword", "newpw");
             Assert.Contains("Password Successfully Changed", customer.Get("Home/Pass"));
             customer.Get("Home/Logout");
             Assert.EndsWith("/Home/login", customer.Post("Home/checklogin", "Name", "Sara_Ali", "Password", "pw12"));
@@ -108,6 +108,38 @@ namespace Railway.Tests
             var id = Regex.Match(staff.Get("staff/showfare"), @"/Staff/Updatefare/(\d+)").Groups[1].Value;
             Assert.EndsWith("/Staff/showfare", staff.Post("Staff/Updatefare", "ReceiptId", id, "source", "Multan", "dest", "Peshawar", "Class", "Economy", "fareRate", "950"));
             Assert.Contains("\"fareRate\":\"950\"", staff.Get("Home/getFare?fid=Multan&tid=Peshawar&cid=Economy"));
+        }
+        [Fact]
+        public void Admin_RemovesStaffAndAnnouncementsOnlyForALogin()
+        {
+            var admin = Admin();
+            admin.Post("Admin/create", "Emp_id", "E9", "EmpName", "Asad_Mir", "Address", "Sukkur", "Phone", "03009876543", "Date_joined", "2024-03-01", "Gender", "Male");
+            admin.Post("Admin/AddAnnouncements", "title", "Fog delays", "descript", "Trains run late this week.");
+            var id = Regex.Match(admin.Get("Admin/Announce"), @"deleteAnc/(\d+)").Groups[1].Value;
+            Assert.EndsWith("/Home/Login", server.Visit().Post("Admin/removeStaff", "emp", "E9"));
+            admin.Get("Admin/deleteAnc/" + id);
+            Assert.Contains("Asad_Mir", admin.Get("Admin/Viewstaff"));
+            Assert.Contains("Fog delays", admin.Get("Admin/Announce"));
+            admin.Post("Admin/deleteAnc/" + id, "__RequestVerificationToken", admin.Token("Admin/Announce"));
+            Assert.DoesNotContain("Fog delays", admin.Get("Admin/Announce"));
+            // Renamed, the employee no longer has a user account of that name, and is still removed.
+            admin.Post("Admin/updatestaff", "Emp_id", "E9", "EmpName", "Asad_Mirza", "Address", "Sukkur", "Phone", "03009876543", "Date_joined", "2024-03-01", "Gender", "Male");
+            Assert.EndsWith("/Admin/viewstaff", admin.Post("Admin/removeStaff", "emp", "E9"));
+            Assert.DoesNotContain("Asad_Mir", admin.Get("Admin/Viewstaff"));
+        }
+
+        [Fact]
+        public void Staff_SeatFormsAskForALoginAndASeatNumber()
+        {
+            var admin = Admin();
+            var token = admin.Token("Staff/Pass");
+            admin.Get("Home/Logout");
+            Assert.EndsWith("/Home/Login", admin.Post("Staff/upuser", "__RequestVerificationToken", token, "Username", "admin", "Password", "pw12", "rPassword", "pw12"));
+            Assert.EndsWith("/Home/Login", admin.Response("Staff/Confirmseat/1").Headers.Location.OriginalString);
+            admin = Admin();
+            Assert.Equal(404, (int)admin.Response("Staff/Confirmseat/999").StatusCode);
+            Assert.EndsWith("/Staff/Seats", admin.Post("Staff/addSeats", "from", "Multan", "to", "Quetta", "trainclass", "Economy", "train", "Bolan Mail", "Seat_Id", "", "date", "2024-05-01", "custmor", "Ali"));
+            Assert.Contains("Enter Seat in digits", admin.Get("Staff/Seats"));
         }
     }
 }

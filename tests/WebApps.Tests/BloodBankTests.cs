@@ -34,7 +34,9 @@ namespace WebApps.Tests
             Assert.Contains("<td>Omar</td><td>O-</td>", donors);
             Assert.Equal("/Acceptor/UpdationSuccessful", acceptor.Post("Acceptor/UpdateInfo", "phone", "0333-7654321", "pass", "acceptor"));
             Assert.Contains("0333-7654321", acceptor.Get("Acceptor/DisplayAcceptor"));
-            Assert.Equal("/Acceptor/PasswordUpdationSuccessful", acceptor.Post("Acceptor/ConfirmPassword", "newpass", "s3cret"));
+            // A password form that the page did not give out changes nothing.
+            Assert.NotEqual("/Acceptor/PasswordUpdationSuccessful", acceptor.Post("Acceptor/ConfirmPassword", "newpass", "x"));
+            Assert.Equal("/Acceptor/PasswordUpdationSuccessful", acceptor.Post("Acceptor/ConfirmPassword", "__RequestVerificationToken", acceptor.Token("Acceptor/ChangePassword"), "newpass", "s3cret"));
             acceptor.Get("Acceptor/AccepLogout");
             Assert.DoesNotContain("Welcome", acceptor.Get("About/About"));
             Assert.Contains("Wrong name or password", acceptor.Post("Home/Index", "name", "acceptor", "password", "acceptor"));
@@ -51,7 +53,7 @@ namespace WebApps.Tests
             Assert.DoesNotContain("Rabia", acceptors);
             Assert.Equal("/Donor/UpdationSuccessful", donor.Post("Donor/UpdateInfo", "phone", "0301-1234567", "pass", "donor", "availability", "Weekends"));
             Assert.Contains("<td>Weekends</td>", donor.Get("Donor/DisplayDonor"));
-            Assert.Equal("/Donor/PasswordUpdationSuccessful", donor.Post("Donor/ConfirmPassword", "newpass", "n3w"));
+            Assert.Equal("/Donor/PasswordUpdationSuccessful", donor.Post("Donor/ConfirmPassword", "__RequestVerificationToken", donor.Token("Donor/ChangePassword"), "newpass", "n3w"));
             donor.Get("Donor/DonLogout");
             Assert.Equal("/Donor", donor.Post("Home/Index", "name", "donor", "password", "n3w"));
         }

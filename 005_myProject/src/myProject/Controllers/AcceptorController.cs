@@ -140,6 +140,7 @@ namespace MyProject.Controllers
         }
 
         [HttpPost]
+        [ValidateAntiForgeryToken]
         public ActionResult ConfirmPassword()
             {
                 string password = Request["newpass"];

@@ -77,6 +77,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult create(Employee emp)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             TempData["eid"] = emp.Emp_id;
             TempData["n"] = emp.EmpName;
             TempData["adr"] = emp.Address;
@@ -129,6 +131,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult Updatestaff(Employee emp)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             if (emp.EmpName.Length <= 3)
             {
                 TempData["ustaffmsg"] = "Please enter Full Name!!!";
@@ -159,6 +163,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult removeStaff()
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             var str = Request["emp"];
             var e = db.Employees.Find(str);
             string name = e.EmpName;
@@ -172,7 +178,8 @@ namespace myproject.Controllers
             db.Employees.Remove(e);
             
                 var u = db.Users.Find(f);
-                db.Users.Remove(u);
+                if (u != null)
+                    db.Users.Remove(u);
                 db.SaveChanges();
                 return RedirectToAction("viewstaff");            
             
@@ -216,6 +223,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult AddAnnouncements()
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             var title = Request["title"];
             var desc = Request["descript"];
             if (title.Length <= 4)
@@ -236,8 +245,12 @@ namespace myproject.Controllers
             }
         }
 
+        [HttpPost]
+        [ValidateAntiForgeryToken]
         public JsonResult deleteAnc(string id)
           {
+              if (Session["login"] == null)
+                  return Json(new { success = false });
               var temp = (object)null;
               var success = false;
               try
@@ -277,6 +290,8 @@ namespace myproject.Controllers
         
         public ActionResult Addtrain(Train t)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             if (ModelState.IsValid)
             {
                 var tr = db.Trains.Find(t.train_name);
@@ -324,6 +339,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult deltr(Train t)        
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             var s = Request["trname"];
             var tr = db.Trains.Find(s);
 
@@ -355,6 +372,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult Updatetrain(Train t)
         {       
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             if (t.train_name.Length <= 3)
             {
                 TempData["utrainmsg"] = "Please enter Correct Name!!!";
@@ -409,6 +428,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult Addst(Station t)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             var tr = t.St_name;
             var ids = db.Stations.Find(t.St_name);
             TempData["stname"] = t.St_name;
@@ -432,6 +453,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult Updatestat(Station t)
         {            
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             if (t.St_name.Length <= 3)
             {
                 TempData["ustatmsg"] = "Please enter Correct Name!!!";
@@ -473,6 +496,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult delst(Station t)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             var s = Request["stname"];
             var st = db.Stations.Find(s);
 
@@ -546,6 +571,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult Trainschedule(Time t)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             TempData["at"] = t.Ariv_time;
             TempData["dt"] = t.Depart_time;
             if (t.tname == "0")
@@ -595,6 +622,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult Delschedule(Time t)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             var tid = Request["trname"];
             int i = int.Parse(tid);
 
@@ -608,6 +637,8 @@ namespace myproject.Controllers
         [HttpPost]
         public ActionResult Updateschedule(Time t)
         {
+            if (Session["login"] == null)
+                return RedirectToAction("Login", "Home");
             
             if (t.Ariv_time.Length <= 4)
             {

@@ -138,6 +138,7 @@ namespace MyProject.Controllers
         }
 
         [HttpPost]
+        [ValidateAntiForgeryToken]
         public ActionResult ConfirmPassword()
         {
             var newpass = Request["newpass"];

@@ -211,8 +211,13 @@ namespace myproject.Controllers
         }
         //// Update User Password/////////////////////////////////////////
         [HttpPost]
+        [ValidateAntiForgeryToken]
         public ActionResult upuser()
         {
+            if (Session["login"] == null)
+            {
+                return RedirectToAction("Login", "Home");
+            }
             String name = Request["Username"];
             string pass = Request["Password"];
             string rpass = Request["rPassword"];

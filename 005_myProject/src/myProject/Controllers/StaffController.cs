@@ -19,6 +19,9 @@ namespace myproject.Controllers {
 
         [HttpPost]
         public ActionResult AddAnnouncements() { // post request for staff index to add announcements.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             String titl = Request["title"]; // extract title from request.
             String desc = Request["descript"]; // extract description from request.
             if (titl.Length <= 4) { // chech if title length is less then 4.
@@ -59,6 +62,9 @@ namespace myproject.Controllers {
 
         [HttpPost]
         public ActionResult addFare() { // post request for add fare page to add fare.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             String from = Request["source"]; // extract source from request.
             String to = Request["dest"]; // extract dest from request.
             String cls = Request["Class"]; // extract Class from request.
@@ -107,6 +113,9 @@ namespace myproject.Controllers {
         }
         [HttpPost]
         public ActionResult Updatefare(Fare f) { // post request for update fare page to update fare.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             if (!IsDigitsOnly(f.fareRate)) { // chack fare when it is containing only digits.
                 TempData["ufaremsg"] = "Enter Fare in digits!!!!"; // store message in temporary data and return to the update fare.
                 return RedirectToAction("Updatefare", "Staff", new { id = f.ReceiptId });
@@ -147,6 +156,9 @@ namespace myproject.Controllers {
 
         [HttpPost]
         public ActionResult delfare(Fare f) { // post request for delete fare page to delete fare.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             String i = Request["trname"];
             int idcntr = int.Parse(i);
             Fare s = db.Fares.Find(idcntr); //  check id when it is found in Fare table.
@@ -157,6 +169,9 @@ namespace myproject.Controllers {
 
 
         public ActionResult Seats() {
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             ViewBag.Title = "Add Seats";
             ViewBag.stls = db.Stations.ToList(); // call the station table from database in front end.
             ViewBag.trainls = db.Trains.ToList(); // call the train table from database in front end.
@@ -182,6 +197,9 @@ namespace myproject.Controllers {
 
         [HttpPost]
         public ActionResult addSeats() { // post request for add seats page to add seats.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             String from = Request["from"]; // extract from from request.
             String to = Request["to"]; // extract to from request.
             String trainclass = Request["trainclass"]; // extract trainclass from request.
@@ -192,7 +210,11 @@ namespace myproject.Controllers {
             TempData["cust"] = cst; // keep the entered customer for the form.
             TempData["seat"] = seat; // keep the entered seat for the form.
             TempData["dat"] = dat; // keep the entered date for the form.
-            int s = int.Parse(seat);
+            int s;
+            if (!int.TryParse(seat, out s)) { // check seat when it is containing only digits.
+                TempData["seatmsg"] = "Enter Seat in digits!!!!"; // store message in temporary data and return to the seat.
+                return RedirectToAction("Seats", "Staff");
+            }
             if (train == "0") { // check train when it is empty or not.
                 TempData["seatmsg"] = "Please Select Train!!!"; // store message in temporary data and return to the seat.
                 return RedirectToAction("Seats", "Staff");
@@ -253,6 +275,9 @@ namespace myproject.Controllers {
         }
         [HttpPost]
         public ActionResult updatest(Ticket t) { // post request for seats page to update seats.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             if (!IsDigitsOnly(t.Seat_Id.ToString())) { // chack total_seat when it is containing  only digits.
                 TempData["useatmsg"] = "Enter Seat in digits!!!!"; // store message in temporary data and return to the Update seat .
                 return RedirectToAction("Updateseat", "Staff", new { id = t.Tid });
@@ -288,6 +313,9 @@ namespace myproject.Controllers {
         }
         [HttpPost]
         public ActionResult delseat(Ticket t) { // post request for delete seat page to delete seat.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             String i = Request["trname"];
             int idcntr = int.Parse(i);
             Ticket tr = db.Tickets.Find(idcntr); //  check id when it is found in Ticket table.
@@ -298,7 +326,13 @@ namespace myproject.Controllers {
             return RedirectToAction("showseats");
         }
         public ActionResult Confirmseat(int id = 0) { // get request for add confirmseat when staff click on confirm seat.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             Ticket tr = db.Tickets.Find(id); // check id when it is found in Ticket table.
+            if (tr == null) {
+                return HttpNotFound(); // if not then not found the page.
+            }
             Soldticket s = new Soldticket { // assigning values to Soldticket class object.
                 Id = 1,
                 Source = tr.Source,
@@ -318,6 +352,9 @@ namespace myproject.Controllers {
 
         [HttpPost]
         public ActionResult updatesold(Soldticket t) { // post request for seats page to update seats.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             if (!IsDigitsOnly(t.Seat_Id.ToString())) { // chack total_seat when it is containing  only digits.
                 TempData["useatmsg"] = "Enter Seat in digits!!!!"; // store message in temporary data and return to the Update seat.
                 return RedirectToAction("Updatesold", "Staff", new { id = t.Id });
@@ -352,6 +389,9 @@ namespace myproject.Controllers {
         }
         [HttpPost]
         public ActionResult delsold(Soldticket t) { // post request for delete sold page to delete seat.
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             String i = Request["trname"];
             int idcntr = int.Parse(i);
             Soldticket tr = db.Soldtickets.Find(idcntr);  //  check id when it is found in Soldticket table.
@@ -370,7 +410,11 @@ namespace myproject.Controllers {
         }
 
         [HttpPost]
+        [ValidateAntiForgeryToken]
         public ActionResult upuser() {
+            if (Session["login"] == null) { // check user when it is logined or not.
+                return RedirectToAction("Login", "Home");
+            }
             String unm = Request["Username"];// extract Username from request.
             String pass = Request["Password"];// extract Password from request.
             String repass = Request["rPassword"];// extract rePassword from request.
