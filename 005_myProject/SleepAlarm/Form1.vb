@@ -243,9 +243,9 @@ Public Class Form1
     End Sub
 
     Private Sub cboPorts_TextChanged(sender As Object, e As System.EventArgs) Handles cboPorts.TextChanged
-        If Not cboPorts.Text = "" Then
-            ' An empty name is skipped because SerialPort rejects it. The combo is disabled while
-            ' the port is open, so the name changes only while the port is closed.
+        If Not cboPorts.Text = "" AndAlso Not sPort.IsOpen Then
+            ' An empty name is skipped because SerialPort rejects it, and so is any name while the
+            ' port is open: refreshing the ports then puts the saved name back in the combo.
             sPort.PortName = cboPorts.Text
         End If
     End Sub

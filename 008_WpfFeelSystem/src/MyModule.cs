@@ -710,11 +710,10 @@ namespace WpfFeelSystem
             {
                 if ((arr[i] >= 0x4e00) && (arr[i] <= 0x9fbb))
                 {
-                    return false;
+                    return true;
                 }
-                return true;
             }
-            return true;
+            return false;
         }
         #endregion
 

@@ -174,6 +174,17 @@ namespace MyProject.Tests
             Assert.Equal("2+2=?", ((TextBox)Get(tm, "ti")).Text);
             Assert.False(tm.bj);
 
+            // A fill-in question shows its answer in the answer box, and saving keeps it.
+            Seed("语文", "填空题", 1, "北京", "", "", "", "");
+            ((TabControl)Get(tm, "tabControl1")).SelectedIndex = 3;
+            grid = (DataGridView)Get(tm, "dataGridView5");
+            grid.CurrentCell = grid[2, 0];
+            Call(tm, "xuanzhong", grid);
+            Call(tm, "btn_updata_Click");
+            Assert.Equal("北京", ((TextBox)Get(tm, "txt_daan")).Text);
+            Answering(() => Call(tm, "bt_keep_Click"));
+            Assert.Equal("北京", Rows("题型='填空题'").Rows[0]["答案"]);
+
             // The Delete key removes the checked rows on every tab (here 多选题), the menu too.
             Seed("语文", "多选题", 3, "AC", "a", "b", "c", "d");
             ((TabControl)Get(tm, "tabControl1")).SelectedIndex = 1;
@@ -218,6 +229,8 @@ namespace MyProject.Tests
             Assert.Equal(11, grid.Rows.Count);
             Call(tm, "btn_all_Click");
             Assert.Equal(100, grid.Rows.Count);
+            ((TextBox)Get(tm, "txt_search")).Text = "题1*";
+            Assert.Contains("提示:没有查到有关这个题目的任何信息!", Answering(() => Call(tm, "btn_search_Click")));
 
             Assert.Single(Answering(() => Call(tm, "bt_data_Click"), ok: false));
             Assert.Equal(250, Rows("科目='语文' and 题型='单选题'").Rows.Count);
@@ -234,6 +247,8 @@ namespace MyProject.Tests
         {
             Seed("语文", "单选题", 20, "B", "甲", "乙", "丙", "丁");
             Seed("语文", "多选题", 20, "AC", "a", "b", "c", "d");
+            // A question with only option A filled keeps its answer.
+            Seed("语文", "单选题", 1, "A", "唯一", "", "", "");
             var tm = Hosted(new TitleManage { Dock = DockStyle.Fill });
             var change = (Control)Get(tm, "bt_change");
             foreach (int tab in new[] { 0, 1 })
@@ -241,9 +256,13 @@ namespace MyProject.Tests
                 ((TabControl)Get(tm, "tabControl1")).SelectedIndex = tab;
                 tm.tabControl2_SelectedIndexChanged(null, EventArgs.Empty);
                 Call(tm, "bt_change_Click");
+                // Turning to another tab meanwhile leaves the shuffle on its own rows, and the
+                // tab's query and the shuffle's updates each keep their own connection.
+                ((TabControl)Get(tm, "tabControl1")).SelectedIndex = 2;
                 Pump(() => change.Enabled);
             }
-            foreach (DataRow r in Rows("题型='单选题'").Rows)
+            Assert.Equal("A", Rows("选项1='唯一'").Rows[0]["答案"]);
+            foreach (DataRow r in Rows("题型='单选题' and 选项2<>''").Rows)
             {
                 Assert.NotEqual("B", r["答案"]);
                 Assert.Equal("乙", r["选项" + (r["答案"].ToString()[0] - 'A' + 1)]);
@@ -356,8 +375,17 @@ namespace MyProject.Tests
             control.GetMethod("OnMouseLeave", Any).Invoke(bq, new object[] { EventArgs.Empty });
             Assert.Equal(new[] { "40", "30" }, new[] { Ini("标题", "left2"), Ini("标题", "top2") });
 
-            // A judge panel's name font goes to [评委姓名], the section its layout is read from.
+            // A judge panel keeps the saved hidden photo setting, and a rename is its name.
+            Class_Function.WriteIni("评委", "是否可见", "False");
             var pw = Hosted(new Control_Pw());
+            Assert.False(pw.Bool_Pic_Pw);
+            Assert.Equal("False", Ini("评委", "是否可见"));
+            Call(pw, "重命名ToolStripMenuItem_Click");
+            ((TextBox)Get(pw, "tb_name")).Text = "王芳";
+            Call(pw, "button1_Click");
+            Assert.Equal("王芳", pw.Str_name);
+
+            // A judge panel's name font goes to [评委姓名], the section its layout is read from.
             Call(pw, "Panel_GotFocus", Get(pw, "panel2"), EventArgs.Empty);
             Assert.Equal("评委姓名", MyProjectPublicVar.strbiaoshi);
             Answering(() => Call(pw, "设置姓名字体ToolStripMenuItem_Click"));

@@ -20,11 +20,11 @@ namespace MyProject
             SetStyle(ControlStyles.UserPaint | ControlStyles.ResizeRedraw | ControlStyles.AllPaintingInWmPaint | ControlStyles.OptimizedDoubleBuffer, true);
             DoubleBuffered = true;
             UpdateStyles();
-            // InitializeComponent must run before Str_name and Bool_Pic_Pw are set, because their
-            // setters touch Lb_Name and pic_Zp.
+            // InitializeComponent must run before Str_name is set, because its setter touches
+            // Lb_Name. The photo setting is left to SetFormat, which reads it from the ini file.
             InitializeComponent();
             Str_name = "1号评委";
-            Bool_Pic_Pw = true;
+            _Bool_Pic_Pw = true;
             SetFormat();
         }
         public Control_Pw(DataRow row, int int_xuhao)
@@ -167,8 +167,8 @@ namespace MyProject
             {
                 _Bool_Pic_Pw = value;
                 pic_Zp.Visible = _Bool_Pic_Pw;
-                // Every assignment persists to one key shared by all judges, including the ones
-                // made in the constructors and in SetFormat.
+                // Every assignment persists to one key shared by all judges, including the one
+                // made in SetFormat.
                 DataClass.Class_Function.WriteIni("评委", "是否可见", value.ToString());
             }
         }
@@ -326,7 +326,7 @@ namespace MyProject
             tb_name.Visible = false;
             button1.Visible = false;
             Lb_Name.Visible = true;
-            Lb_Name.Text = str_name;
+            Str_name = str_name;
             // Quotes are doubled for the SQL literal, so O'Neil is sent as O''Neil.
             MyMc.getsqlcom("update 评委信息 set 评委姓名='" + str_name.Replace("'", "''") + "' where id=" + ID.ToString());
         }

@@ -120,6 +120,7 @@ namespace DataClass
         public static string Mean_Table = "";
         public static string Mean_Field = "";
 
+        [ThreadStatic]
         public static OleDbConnection My_con;
         public static string User_ID = "";
         public static string ShiJuan_id = "";
@@ -1382,14 +1383,10 @@ namespace DataClass
             {
                 if (charSet[i] >= 0x4e00 && charSet[i] <= 0x9fbb)
                 {
-                    return false;
-                }
-                else
-                {
                     return true;
                 }
             }
-            return true;
+            return false;
         }
         #endregion
         public bool panduan()

@@ -6,6 +6,7 @@ using System.Data.OleDb;
 using System.Drawing;
 using System.IO;
 using System.Linq;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using DataClass;
 using DataClass.DealAspose;
@@ -493,6 +494,8 @@ namespace MyProject
 
             // Runs off the UI thread. Every touch of the progress form or of controls must go
             // through Invoke.
+            // The worker keeps the table it started on, which a tab switch or search replaces.
+            DataTable table = dt;
             Action handler = () =>
             {
                 int updatedCount = 0;
@@ -507,7 +510,7 @@ namespace MyProject
                     // All updates share one transaction. Any exception rolls back every image
                     // written in this batch.
                     tran = conn.BeginTransaction();
-                    for (int i = 0; i < dt.Rows.Count; i++)
+                    for (int i = 0; i < table.Rows.Count; i++)
                     {
                         // Row i takes the file numbered i+1, because file names are 1-based.
                         int sequence = i + 1;
@@ -539,7 +542,7 @@ namespace MyProject
                         using (OleDbCommand command = new OleDbCommand("update 题库 set 照片=? where id=?", conn, tran))
                         {
                             command.Parameters.Add(new OleDbParameter("@0", imageBytes));
-                            command.Parameters.Add(new OleDbParameter("@1", dt.Rows[i]["id"]));
+                            command.Parameters.Add(new OleDbParameter("@1", table.Rows[i]["id"]));
                             command.ExecuteNonQuery();
                         }
 
@@ -554,7 +557,7 @@ namespace MyProject
                     // rows, 51.jpg is listed here.
                     foreach (KeyValuePair<int, string> pair in imageMap)
                     {
-                        if (pair.Key > dt.Rows.Count)
+                        if (pair.Key > table.Rows.Count)
                         {
                             notFoundPathFiles.Add(Path.GetFileName(pair.Value));
                         }
@@ -563,7 +566,7 @@ namespace MyProject
                     // The commit happens before the summary is shown, so the counts describe data
                     // that has already been saved.
                     tran.Commit();
-                    string resultMessage = "批量加图完成！\r\n当前题型题目数：" + dt.Rows.Count + "\r\n成功覆盖：" + updatedCount + " 张\r\n超出题目范围：" + notFoundPathFiles.Count + " 张\r\n超过3M未导入：" + oversizeCount + " 张\r\n无效文件名：" + invalidNameFiles.Count + " 个\r\n重复序号文件：" + duplicateFiles.Count + " 个";
+                    string resultMessage = "批量加图完成！\r\n当前题型题目数：" + table.Rows.Count + "\r\n成功覆盖：" + updatedCount + " 张\r\n超出题目范围：" + notFoundPathFiles.Count + " 张\r\n超过3M未导入：" + oversizeCount + " 张\r\n无效文件名：" + invalidNameFiles.Count + " 个\r\n重复序号文件：" + duplicateFiles.Count + " 个";
 
                     // Each list shows at most 10 names, followed by "等" when more exist, to keep
                     // the message box readable.
@@ -932,6 +935,7 @@ namespace MyProject
                 xuhao.Text = dtTemp.Rows[rowIndex]["序号"].ToString();
                 ti.Text = dtTemp.Rows[rowIndex]["题目"].ToString();
                 daan.Text = dtTemp.Rows[rowIndex]["答案"].ToString();
+                txt_daan.Text = dtTemp.Rows[rowIndex]["答案"].ToString();
                 jiexi.Text = dtTemp.Rows[rowIndex]["解析"].ToString();
                 // Only the choice tabs (flag 0 and 1) select 选项1 to 选项5. Reading them on the other
                 // tabs would fail because those columns are not there.
@@ -1436,8 +1440,9 @@ namespace MyProject
             {
                 return;
             }
-            // Quotes are doubled to keep the DataTable filter expression valid.
-            DataRow[] array = this.dt.Select("题目 like '%" + value.Replace("'", "''") + "%'");
+            // Quotes are doubled and the wildcard and bracket characters are bracketed, to keep the
+            // DataTable filter expression valid and to match them as written.
+            DataRow[] array = this.dt.Select("题目 like '%" + Regex.Replace(value, @"[*%\[\]]", "[$0]").Replace("'", "''") + "%'");
             if (array.Length == 0)
             {
                 Paway.Windows.Forms.Frm_msg.show("提示", "没有查到有关这个题目的任何信息!", 1);
@@ -1520,12 +1525,12 @@ namespace MyProject
         }
 
         /// <summary>
-        /// False when the column is not in dt (true/false and fill-in queries have no option
-        /// columns) or when the value is empty.
+        /// False when the column is not in the row's table (true/false and fill-in queries have no
+        /// option columns) or when the value is empty.
         /// </summary>
         private bool contain(string str, DataRow dr)
         {
-            if (!dt.Columns.Contains(str))
+            if (!dr.Table.Columns.Contains(str))
             {
                 return false;
             }
@@ -1656,6 +1661,9 @@ namespace MyProject
             frmPro.Text = "变换答案";
             frmPro.Show();
             bt_change.Enabled = false;
+            // The worker keeps the table and type it started on, which a tab switch or search replaces.
+            DataTable table = dt;
+            string type = tx;
             Action handler = delegate
             {
                 string text = "";
@@ -1663,21 +1671,22 @@ namespace MyProject
                 string text3 = "";
                 DataRow dataRow = null;
                 Random random = new Random();
-                for (int i = 0; i < dt.Rows.Count; i++)
+                for (int i = 0; i < table.Rows.Count; i++)
                 {
-                    dataRow = dt.Rows[i];
-                    if (tx == "单选题")
+                    dataRow = table.Rows[i];
+                    if (type == "单选题")
                     {
                         int num = returnnum(dataRow["答案"].ToString());
-                        int num2 = maxnum(dt.Rows[i]);
+                        int num2 = maxnum(table.Rows[i]);
                         int num3;
-                        // The loop redraws until the new position differs from the current answer.
-                        // With answer B (2) and four options it picks 1, 3 or 4.
+                        // The loop redraws until the new position differs from the current answer,
+                        // unless the answer is the only option. With answer B (2) and four options
+                        // it picks 1, 3 or 4.
                         do
                         {
                             num3 = random.Next(1, num2);
                         }
-                        while (num3 == num && num2 > 1);
+                        while (num3 == num && num2 > 2);
 
                         // The option texts are swapped and the answer letter moves with them. For
                         // example, with answer B and a draw of 4, the text of 选项2 and 选项4 is
@@ -1690,7 +1699,7 @@ namespace MyProject
                         MyMc.getsqlcom(strUpdate, dataRow["答案"].ToString(), dataRow["选项1"].ToString(), dataRow["选项2"].ToString(), dataRow["选项3"].ToString(), dataRow["选项4"].ToString(), dataRow["选项5"].ToString(), dataRow["id"].ToString());
                     }
 
-                    if (tx == "多选题")
+                    if (type == "多选题")
                     {
                         text3 = (text2 = "");
                         // Splits the filled options into correct letters (text2) and wrong letters
